@@ -1,0 +1,120 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Drives the program's own forms as a user does: every test body runs on one UI thread, where
+''' the program's default form instances live, and a timer answers the modal message boxes and
+''' dialogs that the program opens.
+''' </summary>
+Friend Module Screen
+    Friend ReadOnly Messages As New List(Of String)
+    Private ReadOnly answers As New Queue(Of DialogResult)
+    Private ReadOnly steps As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
+    Private ReadOnly jobs As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private worker As Thread
+    Private ticker As System.Windows.Forms.Timer
+    Private started As Boolean
+
+    ''' <summary>The program's own default form instances, as My.Forms gives them to its code.</summary>
+    Friend ReadOnly Property Forms As Global.ExamAnalysis.My.MyProject.MyForms
+        Get
+            Return Global.ExamAnalysis.My.MyProject.Forms
+        End Get
+    End Property
+
+    Friend ReadOnly Folder As String = Application.StartupPath
+    Friend ReadOnly Examples As String = Path.Combine(Folder, "examples")
+
+    ''' <summary>Runs a test body on the UI thread and rethrows what it throws.</summary>
+    Sub Run(job As Action)
+        If worker Is Nothing Then
+            worker = New Thread(Sub()
+                                    For Each j In jobs.GetConsumingEnumerable()
+                                        j()
+                                    Next
+                                End Sub)
+            worker.SetApartmentState(ApartmentState.STA)
+            worker.IsBackground = True
+            worker.Start()
+        End If
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim()
+        jobs.Add(Sub()
+                     Try
+                         If ticker Is Nothing Then
+                             ticker = New System.Windows.Forms.Timer With {.Interval = 30}
+                             AddHandler ticker.Tick, AddressOf Tick
+                             ticker.Start()
+                         End If
+                         Messages.Clear() : answers.Clear() : steps.Clear()
+                         If Not started Then
+                             started = True
+                             Answer(DialogResult.No)
+                             Forms.topForm.Show()
+                             Application.DoEvents()
+                         End If
+                         job()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         done.Set()
+                     End Try
+                 End Sub)
+        done.Wait()
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    ''' <summary>The answer that the next Yes/No message box gets; a box left unanswered gets No.</summary>
+    Sub Answer(r As DialogResult)
+        answers.Enqueue(r)
+    End Sub
+
+    ''' <summary>What to do with the form of this name (or type name) once it is shown.</summary>
+    Sub OnShown(name As String, act As Action(Of Form))
+        steps.Enqueue(New KeyValuePair(Of String, Action(Of Form))(name, act))
+    End Sub
+
+    ''' <summary>Raises a control's Click as a user's click does, visible or not.</summary>
+    Sub Click(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Answers the file dialog that is open: types the name and clicks Open.</summary>
+    Sub ChooseFile(dialog As FileDialog, fileName As String)
+        CType(Field(dialog, "fileNameComboBox"), ComboBox).Text = fileName
+        CType(Field(dialog, "openSaveButton"), Button).PerformClick()
+    End Sub
+
+    Function Field(o As Object, name As String) As Object
+        Dim t = o.GetType()
+        Do Until t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance) IsNot Nothing
+            t = t.BaseType
+        Loop
+        Return t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Visible Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(Field(f, "msgbox_text"))
+                If Field(f, "msgbox_buttons") = MessageBoxButtons.OK Then
+                    f.DialogResult = DialogResult.OK
+                Else
+                    f.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.No)
+                End If
+                Return
+            End If
+            If steps.Count > 0 AndAlso (steps.Peek().Key = f.Name Or steps.Peek().Key = f.GetType().Name) Then
+                steps.Dequeue().Value.Invoke(f)
+                Return
+            End If
+        Next
+    End Sub
+
+    ''' <summary>The last message box text that contains the given words.</summary>
+    Function Said(words As String) As Boolean
+        Return Messages.Any(Function(m) m.Contains(words))
+    End Function
+End Module
