@@ -87,14 +87,14 @@ err_handler:
 
         eof_ = False
         lineCtr = 0
-        ' Header pass. It skips blank lines, lines containing "WTS ", "EXAM-NAME" or "IDS "
+        ' Header pass. It skips blank lines, lines containing "WTS", "EXAM-NAME" or "IDS "
         ' anywhere (case-insensitive), and lines starting with "!". The first line that matches
         ' none of these is read and ends the loop, so record parsing begins on the line after it.
         Do While fileReader.EndOfStream = False And eof_ = False
             record_ = fileReader.ReadLine
             lineCtr = lineCtr + 1
             If Len(Trim(record_)) > 0 Then
-                If InStr(1, UCase(record_), "WTS ") = 0 And InStr(1, UCase(record_), "EXAM-NAME") = 0 And InStr(1, UCase(record_), "IDS ") = 0 And InStr(1, record_, "!") <> 1 Then eof_ = True
+                If InStr(1, UCase(record_), "WTS") = 0 And InStr(1, UCase(record_), "EXAM-NAME") = 0 And InStr(1, UCase(record_), "IDS ") = 0 And InStr(1, record_, "!") <> 1 Then eof_ = True
             End If
         Loop
         Do While fileReader.EndOfStream = False
@@ -126,9 +126,8 @@ err_handler:
                 ReDim stud.itemPercentScores(inputFormat.nItems - 1)
                 stud.stId = ident
                 If inputFormat.criterionScore = True Then
-                    ' Trim strips the whole record before the split, including any spaces at its
-                    ' start.
-                    record_ = Trim(record_)
+                    ' Only the end is trimmed: a blank first answer is a valid missing answer.
+                    record_ = RTrim(record_)
                     chopped = Split(record_, "#")
                     ' The line must contain exactly one "#", with the criterion score after it and
                     ' the answers before it.
@@ -278,7 +277,6 @@ err_handler:
         'set all item and studs statistics to zero
         For i = 0 To inputFormat.nItems - 1
             item = items(i)
-            item.numNA = 0
             ReDim item.quintDifs(runFormat.quintiles - 1)
             ReDim item.quintileUppers(runFormat.quintiles - 1)
             ReDim item.quintileOnFlags(runFormat.quintiles - 1)

@@ -562,7 +562,7 @@ Module MathModule3
             found = False
             Do While (found = False And q <= nq - 1)
                 If items(itemId).groupOnFlags(q) = 1 Then
-                    If stemp(p) <= items(itemId).groupUpperBounds(q) Then
+                    If stemp(p) <= items(itemId).groupUpperBounds(q) Or q = nq - 1 Then
                         freqsByGroup(q) = freqsByGroup(q) + 1
                         found = True
                     End If
@@ -691,8 +691,8 @@ Module MathModule3
                 found1 = False
                 Do Until p >= runFormat.numUnequalGroup Or found1 = True
                     ' Portions are z cutoffs in ascending order, and the first one at or above the
-                    ' student's z takes the student.
-                    If z <= portions(p) Then
+                    ' student's z takes the student; the last group is open at the top.
+                    If z <= portions(p) Or p = runFormat.numUnequalGroup - 1 Then
                         found1 = True
                         item.groupTestScoreMean(p) = item.groupTestScoreMean(p) + Math.Round(studs(q).percentTotalScore, 2)
                         groupFreqs(p) = groupFreqs(p) + 1

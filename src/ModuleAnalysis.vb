@@ -780,7 +780,7 @@ Module ModuleAnalysis
         If inputFormat.iDsOn = True Then
             temStringx = " ID:" & items(itemId).itemID
         End If
-        kr20Item = kr20Item & itemId + 1 & " NumQuntiles:5 Difficulty:" & System.Math.Round(temDoubleq(itemId), 0) & " " & deScript & ":" & rPair & _
+        kr20Item = kr20Item & itemId + 1 & " NumQuntiles:" & runFormat.quintiles & " Difficulty:" & System.Math.Round(temDoubleq(itemId), 0) & " " & deScript & ":" & rPair & _
          temStringx & vbNewLine
 
         lineText = ""
@@ -1270,6 +1270,7 @@ Module ModuleAnalysis
             'deviation from moving the top end down
             If output.tEnd <= 0 Then
                 t4 = True
+                topGain = 0
             Else
                 topRank = studs(output.tEnd).rank
 
@@ -1292,6 +1293,7 @@ Module ModuleAnalysis
             'deviation from moving the bottom start up
             If output.bStart = 0 Then
                 t4 = False
+                bottomGain = 0
             Else
                 r3_rank = studs(output.bStart).rank
 
@@ -1331,6 +1333,7 @@ Module ModuleAnalysis
                 t2 = True
                 output.mEnd = r4_gp
                 output.bStart = r1_gp
+                output.bEnd = bEndGp
             ElseIf topGain > 0 Then
                 t2 = True
                 bothDev = MathModule3.getDeviation(tBasis, mBasis, bBasis, output.tStart, r3_gp, r2_gp, r4_gp, r1_gp, bEndGp)

@@ -145,7 +145,7 @@ Err_Handler:   'error handling for file not found
         Me.inFileNameText.Text = fileName    ' display file name in caption
 
         '' parse out stem for report; default output directory to directory input file is in
-        index = InStrRev(fileName, "\")
+        index = InStrRev(fileName, IO.Path.DirectorySeparatorChar)
 
         file = New FileInfo(fileName)
         defaultDirectory = file.DirectoryName

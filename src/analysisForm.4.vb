@@ -28,15 +28,15 @@ Partial Public Class analysisForm
         tempInputDirectory = inputFormat.inputDirectory
         ' Clears every field of the format. The file stem and input directory are saved first and
         ' put back so the chosen paths survive.
-        inputFormat = Nothing
+        inputFormat = New ClassData.inputFormatStruct
         inputFormat.fileStem = tempFileStem
         inputFormat.inputDirectory = tempInputDirectory
         inputFormat.weightsOn = False
         inputFormat.identiferLength = 0
         inputFormat.ignoreString = ""
         inputFileName = inFileNameText.Text
-        outputFormat = Nothing
-        output = Nothing
+        outputFormat = New ClassData.outputFormatStruct
+        output = New ClassData.outputStruct
         ' With a delimiter only index 0 or 27 is accepted, so the length checked against the first
         ' record comes from the blank count.
         If ((delimiterCombo.SelectedIndex > 0) And (IdentifierLCombo.SelectedIndex > 0 And IdentifierLCombo.SelectedIndex < 27)) Then
@@ -400,7 +400,7 @@ Partial Public Class analysisForm
             k = (i + 1)
             ' Cleared for each key entry so fields set for an earlier item, such as maxChoice, do
             ' not carry over.
-            item = Nothing
+            item = New ClassData.itemStruct
             If (inputFormat.weightsOn) Then
                 item.weight = CSng(weightsArray(i))
             Else

@@ -336,7 +336,7 @@ Partial Public Class analysisForm
             snum = vi + 1 : snum = StrDup(4 - Len(snum), " ") & snum
         Next
 
-        If inputFormat.numConItems > 0 Then
+        If inputFormat.numConItems > 0 Or inputTypeCombo.SelectedIndex = 4 Then
             For vi = 0 To inputFormat.nItems - 1
                 Call findQuintilesINDB(vi)
             Next
@@ -517,12 +517,12 @@ Partial Public Class analysisForm
                     For vi = 0 To inputFormat.numStudents - 1
                         ' Bins are ten points wide with the upper edge inclusive. A total of 73
                         ' goes to bin 7, 70 is moved down to bin 6 (60 to 70), 100 goes to bin 9
-                        ' and 0 stays in bin 0. A total above 100 would index past the ten bins
-                        ' and end in the error handler.
+                        ' and 0 stays in bin 0. A Single total a hair above 100 also goes to bin 9.
                         temInteger = Int(studs(vi).percentTotalScore / 10)
                         If studs(vi).percentTotalScore > 0 And studs(vi).percentTotalScore Mod 10 = 0 Then
                             temInteger = temInteger - 1
                         End If
+                        If temInteger > 9 Then temInteger = 9
                         array1(temInteger) += 1
                     Next
                     ' get nbmax
@@ -630,8 +630,8 @@ Partial Public Class analysisForm
             Dim indI As Integer = 0
             For mj = 0 To items.Count - 1
                 If items(mj).onFlag = 1 Then
-                    ' The page array holds itemID values, not item indices, for drawGraph2.
-                    arra1(indI) = items(mj).itemID
+                    ' The page array holds 1-based item positions, as drawGraph2 reads them.
+                    arra1(indI) = mj + 1
                     indI = indI + 1
                 End If
                 ' A page is drawn after ten active items or at the last item, even if fewer slots

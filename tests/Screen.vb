@@ -46,13 +46,13 @@ Friend Module Screen
                              AddHandler ticker.Tick, AddressOf Tick
                              ticker.Start()
                          End If
-                         Messages.Clear() : answers.Clear() : steps.Clear()
                          If Not started Then
                              started = True
                              Answer(DialogResult.No)
                              Forms.topForm.Show()
                              Application.DoEvents()
                          End If
+                         Messages.Clear() : answers.Clear() : steps.Clear()
                          job()
                      Catch ex As Exception
                          failure = ex
@@ -60,8 +60,8 @@ Friend Module Screen
                          done.Set()
                      End Try
                  End Sub)
-        done.Wait()
-        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+        If Not done.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The program did not return. Messages: " & String.Join(" | ", Messages))
+        If failure IsNot Nothing Then Throw New Exception(failure.Message & vbLf & "Messages: " & String.Join(" | ", Messages), failure)
     End Sub
 
     ''' <summary>The answer that the next Yes/No message box gets; a box left unanswered gets No.</summary>
@@ -113,7 +113,22 @@ Friend Module Screen
         Next
     End Sub
 
-    ''' <summary>The last message box text that contains the given words.</summary>
+    ''' <summary>Runs job on a copy of runFormat and puts the program's own settings back afterwards.</summary>
+    Sub KeepRunFormat(job As Action)
+        Dim kept = runFormat
+        runFormat = New ClassData.runFormatStruct
+        For Each f In GetType(ClassData.runFormatStruct).GetFields()
+            Dim v = f.GetValue(kept)
+            f.SetValue(runFormat, If(TypeOf v Is Array, CType(v, Array).Clone(), v))
+        Next
+        Try
+            job()
+        Finally
+            runFormat = kept
+        End Try
+    End Sub
+
+    ''' <summary>Whether a message box said these words.</summary>
     Function Said(words As String) As Boolean
         Return Messages.Any(Function(m) m.Contains(words))
     End Function
