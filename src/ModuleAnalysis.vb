@@ -194,7 +194,7 @@ Module ModuleAnalysis
             For l = 0 To inputFormat.nItems - 1
                 If items(l).onFlag = 1 Then 'item involves
                     If items(l).itemType = 0 Then 'itemtype discrete
-                        temInteger = Asc(studs(k).rawAnswers(l)) - 64 'convert to string to integer
+                        temInteger = optionIndex(items(l).correctAnswer, studs(k).rawAnswers(l)) 'convert to string to integer
 
                         If temInteger > 0 And temInteger <= 26 Then
                             output.totalAnswerStat(l, temInteger) = output.totalAnswerStat(l, temInteger) + 1
@@ -325,7 +325,7 @@ Module ModuleAnalysis
             If k < 6 Or output.totalAnswerStat(itemId, k) > 0 Or k = _
                 items(itemId).answerIndex Then
                 temY = Chr(64 + k)
-                If temY = items(itemId).correctAnswer Then
+                If k = items(itemId).answerIndex Then
                     temY = "*" & temY
                     quotation = quotation & "   " & temY
                 Else
@@ -390,7 +390,7 @@ Module ModuleAnalysis
                 pro = 0
                 answerCount = 0
                 For l = 0 To inputFormat.numStudents - 1
-                    If Asc(studs(l).rawAnswers(itemId)) = k + 64 Then
+                    If optionIndex(items(itemId).correctAnswer, studs(l).rawAnswers(itemId)) = k Then
                         pro = pro + Math.Round(studs(l).percentTotalScore, 2)
                         answerCount = answerCount + 1
 
@@ -470,6 +470,14 @@ Module ModuleAnalysis
         MsgBox(("ModuleAnalysis:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description))
     End Sub
     ''' <summary>
+    ''' Option number of an answer to a discrete item: A = 1 ... Z = 26, or, when the item's key is
+    ''' a Numeric code, the code itself (1 = A, 2 = B, ...). Other answers give 0 or less (NA).
+    ''' </summary>
+    Public Function optionIndex(ByVal key As String, ByVal answer As String) As Integer
+        If IsNumeric(key) Then Return Val(answer)
+        Return Asc(answer) - 64
+    End Function
+    ''' <summary>
     ''' Formats one tier row: group size, no-answer count, then the percent choosing each shown
     ''' option. Group 1 is the top tier and group 3 the bottom; rtfOn = 1 adds the rtf underline on
     ''' the bottom row.
@@ -509,7 +517,7 @@ Module ModuleAnalysis
 
         For k = startIndex To endIndex
             'to convert question-answer to integer
-            tempI = Asc(studs(k).rawAnswers(itemId)) - 64
+            tempI = optionIndex(items(itemId).correctAnswer, studs(k).rawAnswers(itemId))
             If tempI > 0 And tempI <= 26 Then
                 output.tierAnswerStat(itemId, tempI) = output.tierAnswerStat(itemId, tempI) + 1
             Else

@@ -231,10 +231,10 @@ Partial Public Class analysisForm
 
             ' In fixed columns, a digit starts a continuous full mark of cWidth characters and
             ' anything else a discrete answer of dWidth characters. For example, "AB10C" with
-            ' cWidth 2 and dWidth 1 gives A, B, 10, C.
+            ' cWidth 2 and dWidth 1 gives A, B, 10, C. Discrete data (also Numeric codes) is all dWidth.
             Do Until n > Len(inputFormat.answerString)
                 ReDim Preserve dataArray(k)
-                If IsNumeric(Mid(inputFormat.answerString, n, 1)) Then
+                If IsNumeric(Mid(inputFormat.answerString, n, 1)) And inputTypeCombo.SelectedIndex <> 1 Then
                     width = inputFormat.cWidth
                 Else
                     width = inputFormat.dWidth
@@ -266,7 +266,7 @@ Partial Public Class analysisForm
                 k = 0
                 Do Until n > Len(inputFormat.answerString)
                     ReDim Preserve weightsArray(k)
-                    If IsNumeric(Mid(inputFormat.answerString, n, 1)) Then
+                    If IsNumeric(Mid(inputFormat.answerString, n, 1)) And inputTypeCombo.SelectedIndex <> 1 Then
                         width = inputFormat.cWidth
                     Else
                         width = inputFormat.dWidth
@@ -410,7 +410,7 @@ Partial Public Class analysisForm
             ' n holds the item type found above: 0 is discrete, 1 is continuous.
             If n = 0 Then
                 ' For a letter key this is the position in the alphabet, so "D" gives 4.
-                item.maxChoice = Asc(dataArray(i)) - 64
+                item.maxChoice = optionIndex(dataArray(i), dataArray(i))
                 item.fullRawScore = 1.0!
             ElseIf (n = 1) Then
                 item.fullRawScore = CSng(Val(dataArray(i)))
@@ -421,7 +421,7 @@ Partial Public Class analysisForm
             item.itemID = k
             item.correctAnswer = dataArray(i)
             If n = 0 Then
-                item.answerIndex = Asc(dataArray(i)) - 64
+                item.answerIndex = optionIndex(dataArray(i), dataArray(i))
 
             End If
 
