@@ -36,6 +36,65 @@ err_handler:
         If Len(selectp) > 0 Then outputPath.Text = FolderBrowserDialog1.SelectedPath
     End Sub
 
+    ' The read-only path boxes act as their buttons; Change Path only while it is enabled.
+    Private Sub inFileNameText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles inFileNameText.Click
+        Call browseButton_Click(sender, e)
+    End Sub
+
+    Private Sub outputPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles outputPath.Click
+        If changePathButton.Enabled Then Call changePathButton_Click(sender, e)
+    End Sub
+
+    Private Sub readOut1Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles readOut1Button.Click
+        Call readOutput("notepad.exe", OutfileName1.Text)
+    End Sub
+
+    Private Sub readOut2Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles readOut2Button.Click
+        Call readOutput("winword.exe", OutFileName2.Text)
+    End Sub
+
+    ''' <summary>
+    ''' Opens an output file of the run in the given program, as the export screen's read button does.
+    ''' </summary>
+    Private Sub readOutput(ByVal program As String, ByVal fileName As String)
+        Dim temName As String
+        Dim startProcess As System.Diagnostics.Process
+        On Error GoTo err_handler
+        temName = outputPath.Text & "\" & fileName
+        If Not IO.File.Exists(temName) Then
+            MsgBox("File: " & temName & " Not found.")
+            Exit Sub
+        End If
+        startProcess = New System.Diagnostics.Process
+        With startProcess.StartInfo
+            .FileName = program
+            .Arguments = temName
+            .UseShellExecute = True
+            .ErrorDialog = True     'Allows a message box to pop up.
+        End With
+        startProcess.Start()
+        Exit Sub
+err_handler:
+888:    MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
+    End Sub
+
+    Private Sub exitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
+        End
+    End Sub
+
+    Private Sub updateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles updateButton.Click
+        MsgBox("Exam Analysis Version " & Format(versionNumber, "0.0") & vbCrLf & "Updates are at WelnoTo.com/examAnalysis")
+    End Sub
+
+    ' IRT screen; the button stays hidden as the designer sets it.
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        On Error GoTo err_handler
+        irtForm.ShowDialog()
+        Exit Sub
+err_handler:
+888:    MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
+    End Sub
+
     Public Function readScores() As Boolean
         On Error GoTo err_handler
         Dim i, j, w, n As Integer

@@ -86,6 +86,14 @@ Friend Module Screen
         CType(Field(dialog, "openSaveButton"), Button).PerformClick()
     End Sub
 
+    ''' <summary>Answers the next folder dialog of the analysis screen with this folder.</summary>
+    Sub ChooseFolder(folderName As String)
+        OnShown("DialogForm", Sub(f)
+                                  Forms.analysisForm.FolderBrowserDialog1.SelectedPath = folderName
+                                  f.DialogResult = DialogResult.OK
+                              End Sub)
+    End Sub
+
     Function Field(o As Object, name As String) As Object
         Dim t = o.GetType()
         Do Until t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance) IsNot Nothing
