@@ -167,8 +167,15 @@ Public Class irtForm
             MsgBox("No data loaded")
             Exit Sub
         End If
+        ' Per-item and per-student values stay local, as in the sample: difficulty 0, discrimination 1.
+        Dim ItemParamValues(items.Count - 1) As Single
+        Dim ItemDiscrimValues(items.Count - 1) As Single
+        Dim abilities(studs.Count - 1) As Single
+        Dim p As Single
         For i As Integer = 0 To items.Count - 1
             item = items(i)
+            ItemParamValues(i) = 0
+            ItemDiscrimValues(i) = 1
             items(i) = item
         Next
         ' Same limit as the sample: at most 11 rounds, or fewer once no item moves.
@@ -178,13 +185,21 @@ Public Class irtForm
             For j As Integer = 0 To studs.Count - 1
                 Theta_predicted = 1
                 Dim NR_max As Boolean = False
+                Dim NR_steps As Integer = 0
                 Do Until NR_max
                     DeltaB_Sum = 0
                     DeltaA_Sum = 0
                     For i As Integer = 0 To items.Count - 1
+                        p = getPsuccess(ItemParamValues(i), ItemDiscrimValues(i), Theta_predicted)
+                        DeltaA_Sum += ItemDiscrimValues(i) * (studs(j).rawScoresUnweight(i) - p)
+                        DeltaB_Sum += ItemDiscrimValues(i) * ItemDiscrimValues(i) * p * (1 - p)
                     Next
                     DeltaA = DeltaA_Sum / DeltaB_Sum
-                    If Math.Abs(DeltaA) < 0.05 Then
+                    ' An all-right or all-wrong student never converges, so the steps stop at the
+                    ' same limit as the rounds.
+                    NR_steps += 1
+                    If Math.Abs(DeltaA) < 0.05 Or NR_steps > Max_Iterations Then
+                        abilities(j) = Theta_predicted
                         NR_max = True
                     Else
                         L = Theta_predicted + DeltaA
@@ -200,6 +215,7 @@ Public Class irtForm
                 For NR_k = 0 To 2
                     SumDeviation(NR_k) = 0
                     For S_j = 0 To studs.Count - 1
+                        SumDeviation(NR_k) += Math.Abs(studs(S_j).rawScoresUnweight(Item_j) - getPsuccess(ItemParamValues(Item_j) + DeltaForItemParams(NR_k), ItemDiscrimValues(Item_j), abilities(S_j)))
                     Next
                 Next
                 MaxDeltaIndex = 0
@@ -208,6 +224,7 @@ Public Class irtForm
                 Next
                 If MaxDeltaIndex > 0 Then Errorless = True
                 item = items(Item_j)
+                ItemParamValues(Item_j) += DeltaForItemParams(MaxDeltaIndex)
                 items(Item_j) = item
             Next
             If Errorless = False Then Point_biserial_corrected = True
@@ -217,9 +234,11 @@ Public Class irtForm
         For j As Integer = 0 To studs.Count - 1
             ' A blank pair of lines is added before every fifth entry.
             If j Mod 5 = 0 Then Estimate_Ability &= vbCrLf & vbCrLf
+            Estimate_Ability &= (j + 1) & ": " & abilities(j) & "   "
         Next
         For i As Integer = 0 To items.Count - 1
             If i Mod 5 = 0 Then Estimate_Ability &= vbCrLf & vbCrLf
+            Estimate_Ability &= "Item: " & (i + 1) & ": " & ItemParamValues(i) & " " & ItemDiscrimValues(i) & "   "
         Next
         MsgBox(Estimate_Ability)
     End Sub

@@ -115,7 +115,8 @@ Friend Module Screen
                 Return
             End If
             If steps.Count > 0 AndAlso (steps.Peek().Key = f.Name Or steps.Peek().Key = f.GetType().Name) Then
-                steps.Dequeue().Value.Invoke(f)
+                Dim act = steps.Dequeue().Value
+                f.BeginInvoke(Sub() act(f))
                 Return
             End If
         Next

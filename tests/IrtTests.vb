@@ -1,0 +1,24 @@
+Imports System.Text.RegularExpressions
+
+Public Class IrtTests
+    <Fact>
+    Sub RealThetaRanksAbilitiesByItemsRight()
+        Screen.Run(Sub()
+                       Browse(Input("irt.txt", Discrete("ABCDA", 4, 3, 2, 1, 3, 2)))
+                       Format(1, 0)
+                       Run4()
+                       Messages.Clear()
+                       OnShown("irtForm", Sub(f)
+                                              Click(CType(f, irtForm).realButton)
+                                              Click(CType(f, irtForm).exitButton)
+                                          End Sub)
+                       Click(Screen4().Button2)
+                       Dim report = Messages.Single()
+                       ' Step 4 orders the students by total, so student 1 has 4 right and student 6 has 1.
+                       Dim abilities = Regex.Matches(report, "(?<!Item: )\b(\d): (\S+)").Cast(Of Match).ToDictionary(Function(m) CInt(m.Groups(1).Value), Function(m) CSng(m.Groups(2).Value))
+                       Assert.Equal(6, abilities.Count)
+                       Assert.True(abilities(1) > abilities(6), report)
+                       Assert.Contains("Item: 5: ", report)
+                   End Sub)
+    End Sub
+End Class
