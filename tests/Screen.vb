@@ -137,6 +137,37 @@ Friend Module Screen
         End Try
     End Sub
 
+    ''' <summary>Clicks a menu item of the main window, as a user's click does.</summary>
+    Sub Menu(item As ToolStripMenuItem)
+        item.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Starts the program again on the main window: topForm_Load reads EA-System.txt anew.</summary>
+    Sub Restart()
+        Answer(DialogResult.No)
+        GetType(topForm).GetMethod("topForm_Load", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Forms.topForm, {Forms.topForm, EventArgs.Empty})
+    End Sub
+
+    Friend ReadOnly Settings As String = Path.Combine(Folder, "EA-System.txt")
+
+    ''' <summary>The plain text of EA-System.txt, read with the program's own decryption.</summary>
+    Function SettingsText() As String
+        Return decrypt(File.ReadAllText(Settings))
+    End Function
+
+    ''' <summary>Runs job and puts back EA-System.txt, the licence globals and runFormat afterwards.</summary>
+    Sub KeepSettings(job As Action)
+        Dim kept = File.ReadAllBytes(Settings)
+        Dim keptLicense = license, keptName = username, keptEvaluation = evaluationCopy
+        Try
+            KeepRunFormat(job)
+        Finally
+            File.WriteAllBytes(Settings, kept)
+            license = keptLicense : username = keptName : evaluationCopy = keptEvaluation
+        End Try
+    End Sub
+
     ''' <summary>Whether a message box said these words.</summary>
     Function Said(words As String) As Boolean
         Return Messages.Any(Function(m) m.Contains(words))
