@@ -1,4 +1,5 @@
 ''' <summary>The analysis screen's buttons that start other programs or screens, and its path boxes.</summary>
+<Collection("Program")>
 Public Class ButtonTests
     <Fact>
     Sub ReadOutputButtonsOpenTheReportsOrSayTheyAreMissing()

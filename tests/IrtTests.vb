@@ -1,5 +1,6 @@
 Imports System.Text.RegularExpressions
 
+<Collection("Program")>
 Public Class IrtTests
     <Fact>
     Sub RealThetaRanksAbilitiesByItemsRight()

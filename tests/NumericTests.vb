@@ -1,5 +1,6 @@
 Imports System.Text.RegularExpressions
 
+<Collection("Program")>
 Public Class NumericTests
     ''' <summary>The difficulty, point-biserial and discrimination of every item in an INDB report.</summary>
     Private Shared Function Stats(report As String) As String()

@@ -64,6 +64,22 @@ Friend Module Screen
         If failure IsNot Nothing Then Throw New Exception(failure.Message & vbLf & "Messages: " & String.Join(" | ", Messages), failure)
     End Sub
 
+    ''' <summary>
+    ''' Disposes the program's forms on the UI thread once the tests are done; left to Mono's
+    ''' finalizers, a dialog would lay out its owner after the owner's fonts are gone.
+    ''' </summary>
+    Sub CloseProgram()
+        If worker Is Nothing Then Return
+        Run(Sub()
+                ticker.Stop()
+                Dim all = GetType(Global.ExamAnalysis.My.MyProject.MyForms).GetFields(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Select(Function(x) TryCast(x.GetValue(Forms), Form)).Where(Function(f) f IsNot Nothing)
+                For Each f In all.OrderBy(Function(x) TypeOf x Is topForm).ToList()
+                    f.Dispose()
+                Next
+            End Sub)
+    End Sub
+
     ''' <summary>The answer that the next Yes/No message box gets; a box left unanswered gets No.</summary>
     Sub Answer(r As DialogResult)
         answers.Enqueue(r)

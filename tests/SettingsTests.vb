@@ -1,4 +1,5 @@
 ''' <summary>The licence dialog, run parameters and groups, which the program keeps in EA-System.txt and runFormat.</summary>
+<Collection("Program")>
 Public Class SettingsTests
     <Fact>
     Sub LicenceSaveWithABlankKeyRecordsTheNewNameForTheNextStart()

@@ -1,4 +1,5 @@
 ''' <summary>Step 3's item selection, the Tools screens, zoom and help.</summary>
+<Collection("Program")>
 Public Class ToolsTests
     <Fact>
     Sub ItemsSwitchedOffAreSkippedAndAtLeastTwoStayOn()
