@@ -3,18 +3,21 @@ Imports System.Text.RegularExpressions
 <Collection("Program")>
 Public Class IrtTests
     <Fact>
-    Sub RealThetaRanksAbilitiesByItemsRight()
+    Sub EstimateThetaOnTheSampleAndRealThetaRanksAbilitiesByItemsRight()
         Screen.Run(Sub()
                        Browse(Input("irt.txt", Discrete("ABCDA", 4, 3, 2, 1, 3, 2)))
                        Format(1, 0)
                        Run4()
                        Messages.Clear()
                        OnShown("irtForm", Sub(f)
+                                              Click(CType(f, irtForm).Button2)
                                               Click(CType(f, irtForm).realButton)
                                               Click(CType(f, irtForm).exitButton)
                                           End Sub)
                        Click(Screen4().Button2)
-                       Dim report = Messages.Single()
+                       Assert.Equal(2, Messages.Count)
+                       Assert.Matches("^1: \S+\r\n2: \S+\r\nItem: 1: \S+ 1\r\nItem: 2: ", Messages(0))
+                       Dim report = Messages(1)
                        ' Step 4 orders the students by total, so student 1 has 4 right and student 6 has 1.
                        Dim abilities = Regex.Matches(report, "(?<!Item: )\b(\d): (\S+)").Cast(Of Match).ToDictionary(Function(m) CInt(m.Groups(1).Value), Function(m) CSng(m.Groups(2).Value))
                        Assert.Equal(6, abilities.Count)
