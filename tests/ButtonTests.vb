@@ -8,12 +8,12 @@ Public Class ButtonTests
                        Format(1, 0)
                        Run4()
                        Messages.Clear()
-                       Click(Screen4().readOut1Button)
-                       Click(Screen4().readOut2Button)
+                       Click(AnalysisScreen().readOut1Button)
+                       Click(AnalysisScreen().readOut2Button)
                        Assert.Empty(Messages)
-                       File.Delete(Path.Combine(Screen4().outputPath.Text, "read-RPT.rtf"))
-                       Click(Screen4().readOut2Button)
-                       Assert.Equal({"File: " & Screen4().outputPath.Text & "\read-RPT.rtf Not found."}, Messages)
+                       File.Delete(Path.Combine(AnalysisScreen().outputPath.Text, "read-RPT.rtf"))
+                       Click(AnalysisScreen().readOut2Button)
+                       Assert.Equal({"File: " & AnalysisScreen().outputPath.Text & "\read-RPT.rtf Not found."}, Messages)
                    End Sub)
     End Sub
 
@@ -21,10 +21,10 @@ Public Class ButtonTests
     Sub ReadInputOpensTheInputFile()
         Screen.Run(Sub()
                        Browse("discrete-fixed.txt")
-                       Click(Screen4().readInButton)
+                       Click(AnalysisScreen().readInButton)
                        Assert.Empty(Messages)
-                       Screen4().inFileNameText.Text = " "
-                       Click(Screen4().readInButton)
+                       AnalysisScreen().inFileNameText.Text = " "
+                       Click(AnalysisScreen().readInButton)
                        Assert.Equal({"No input data file on the left selected."}, Messages)
                    End Sub)
     End Sub
@@ -32,7 +32,7 @@ Public Class ButtonTests
     <Fact>
     Sub GotoInstalledDirectoryStartsExplorer()
         Screen.Run(Sub()
-                       Click(Screen4().gotoButton)
+                       Click(AnalysisScreen().gotoButton)
                        Assert.Empty(Messages)
                    End Sub)
     End Sub
@@ -40,7 +40,7 @@ Public Class ButtonTests
     <Fact>
     Sub VersionButtonTellsTheVersionAndWhereUpdatesAre()
         Screen.Run(Sub()
-                       Click(Screen4().updateButton)
+                       Click(AnalysisScreen().updateButton)
                        Assert.Equal({"Exam Analysis Version 1.0" & vbCrLf & "Updates are at WelnoTo.com/examAnalysis"}, Messages)
                    End Sub)
     End Sub
@@ -53,9 +53,9 @@ Public Class ButtonTests
                                               shown = True
                                               Click(CType(f, irtForm).exitButton)
                                           End Sub)
-                       Click(Screen4().Button2)
+                       Click(AnalysisScreen().Button2)
                        Assert.True(shown)
-                       Assert.False(Screen4().Button2.Visible)
+                       Assert.False(AnalysisScreen().Button2.Visible)
                    End Sub)
     End Sub
 
@@ -65,8 +65,8 @@ Public Class ButtonTests
                        Browse("discrete-fixed.txt")
                        Format(1, 0)
                        ChooseFolder(Path.GetTempPath())
-                       Click(Screen4().changePathButton)
-                       Assert.Equal(Path.GetTempPath(), Screen4().outputPath.Text)
+                       Click(AnalysisScreen().changePathButton)
+                       Assert.Equal(Path.GetTempPath(), AnalysisScreen().outputPath.Text)
                    End Sub)
     End Sub
 
@@ -74,16 +74,16 @@ Public Class ButtonTests
     Sub PathBoxesActAsBrowseAndChangePath()
         Screen.Run(Sub()
                        Dim file = Input("box.txt", Discrete("ABC", 3, 2))
-                       OnShown("DialogForm", Sub(f) ChooseFile(Screen4().OpenFileDialog1, file))
-                       Click(Screen4().inFileNameText)
-                       Assert.Equal(file, Screen4().inFileNameText.Text)
-                       Assert.Equal("box-INDB.TXT", Screen4().OutfileName1.Text)
+                       OnShown("DialogForm", Sub(f) ChooseFile(AnalysisScreen().OpenFileDialog1, file))
+                       Click(AnalysisScreen().inFileNameText)
+                       Assert.Equal(file, AnalysisScreen().inFileNameText.Text)
+                       Assert.Equal("box-INDB.TXT", AnalysisScreen().OutfileName1.Text)
                        ChooseFolder(Path.GetTempPath())
-                       Click(Screen4().outputPath)
-                       Assert.Equal(Path.GetDirectoryName(file), Screen4().outputPath.Text)
+                       Click(AnalysisScreen().outputPath)
+                       Assert.Equal(Path.GetDirectoryName(file), AnalysisScreen().outputPath.Text)
                        Format(1, 0)
-                       Click(Screen4().outputPath)
-                       Assert.Equal(Path.GetTempPath(), Screen4().outputPath.Text)
+                       Click(AnalysisScreen().outputPath)
+                       Assert.Equal(Path.GetTempPath(), AnalysisScreen().outputPath.Text)
                    End Sub)
     End Sub
 End Class

@@ -14,7 +14,7 @@ Public Class IrtTests
                                               Click(CType(f, irtForm).realButton)
                                               Click(CType(f, irtForm).exitButton)
                                           End Sub)
-                       Click(Screen4().Button2)
+                       Click(AnalysisScreen().Button2)
                        Assert.Equal(2, Messages.Count)
                        Assert.Matches("^1: \S+\r\n2: \S+\r\nItem: 1: \S+ 1\r\nItem: 2: ", Messages(0))
                        Dim report = Messages(1)

@@ -61,7 +61,7 @@ Public Class SettingsTests
                                                                             p.magnifierText.Text = "20"
                                                                             Click(p.confirmButton)
                                                                         End Sub)
-                                         Click(Screen4().changeRunButton)
+                                         Click(AnalysisScreen().changeRunButton)
                                          Assert.Equal(33.33!, runFormat.tierPercent)
                                          Assert.Equal(1S, runFormat.includeBiser)
                                          Assert.Equal(New Single() {20, 80}, runFormat.difLevelLimits)
@@ -75,7 +75,7 @@ Public Class SettingsTests
                                                                             ' after which Mono's modal loop runs on until the program quits.
                                                                             f.Close()
                                                                         End Sub)
-                                         Click(Screen4().changeRunButton)
+                                         Click(AnalysisScreen().changeRunButton)
                                          Assert.Equal({"Dif Level out ouf range"}, Messages)
                                          Assert.Equal(33.33!, runFormat.tierPercent)
                                          Assert.Equal(New Single() {20, 80}, runFormat.difLevelLimits)
@@ -94,7 +94,7 @@ Public Class SettingsTests
                                                                            p.cor0Text.Text = "0.2"
                                                                            Click(p.confirmSaveButton)
                                                                        End Sub)
-                                        Click(Screen4().changeRunButton)
+                                        Click(AnalysisScreen().changeRunButton)
                                         Assert.Equal({"Profile saved."}, Messages)
                                         Assert.Equal(licence & Chr(30) & "Profile:27,1,0,0,0,100,0,0.2,0.01,0.1,10", SettingsText())
                                         Restart()
@@ -121,7 +121,7 @@ Public Class SettingsTests
                                                                               p.dif0Text.Text, p.dif1Text.Text, p.dis0Text.Text, p.cor0Text.Text, p.rel0Text.Text, p.relContText.Text, p.magnifierText.Text)
                                                           f.Close()
                                                       End Sub)
-                       Click(Screen4().changeRunButton)
+                       Click(AnalysisScreen().changeRunButton)
                        Assert.Equal("0,0,0,0,0,100,0,0,0.01,0.1,10", shown)
                    End Sub)
     End Sub
@@ -136,12 +136,12 @@ Public Class SettingsTests
                                                                     u.unequal2Combo.SelectedIndex = 1
                                                                     Click(u.confirmButton)
                                                                 End Sub)
-                                         Click(Screen4().specifyButton)
+                                         Click(AnalysisScreen().specifyButton)
                                          Assert.True(runFormat.unequal)
                                          Assert.Equal(4, runFormat.numUnequalGroup)
                                          Assert.Equal(1, runFormat.unequalMode)
                                          Assert.Equal(New Single() {25, 50, 75, 100}, runFormat.unequalPortions)
-                                         Assert.Equal("4 Gps based on: Percentage", Screen4().unequalLabel.Text)
+                                         Assert.Equal("4 Gps based on: Percentage", AnalysisScreen().unequalLabel.Text)
                                          OnShown("unequalForm", Sub(f)
                                                                     Dim u = CType(f, unequalForm)
                                                                     u.unequalCombo.SelectedIndex = 2
@@ -149,7 +149,7 @@ Public Class SettingsTests
                                                                     Click(u.confirmButton)
                                                                     f.Close()
                                                                 End Sub)
-                                         Click(Screen4().specifyButton)
+                                         Click(AnalysisScreen().specifyButton)
                                          Assert.Equal({"Error in upper limit detected. Ascending values expected. Change not accepted."}, Messages)
                                          Assert.Equal(New Single() {25, 50, 75, 100}, runFormat.unequalPortions)
                                      End Sub)

@@ -1,19 +1,19 @@
 ''' <summary>The analysis screen's four steps, done through its own controls and handlers.</summary>
 Friend Module Steps
-    Function Screen4() As analysisForm
+    Function AnalysisScreen() As analysisForm
         Return Forms.analysisForm
     End Function
 
     ''' <summary>Step 1: Browse, answering the file dialog with a file from examples (or a full path).</summary>
     Sub Browse(file As String)
-        Dim a = Screen4()
+        Dim a = AnalysisScreen()
         OnShown("DialogForm", Sub(f) ChooseFile(a.OpenFileDialog1, If(Path.IsPathRooted(file), file, Path.Combine(Examples, file))))
         Click(a.browseButton)
     End Sub
 
     ''' <summary>Step 2 with the given data type (1 Discrete ... 4 Scores only) and delimiter (0 None, 1 ",", 2 "|").</summary>
     Sub Format(dataType As Integer, delimiter As Integer, Optional criterion As Boolean = False, Optional numeric As Boolean = False, Optional width As Integer = 1)
-        Dim a = Screen4()
+        Dim a = AnalysisScreen()
         a.inputTypeCombo.SelectedIndex = dataType
         a.delimiterCombo.SelectedIndex = delimiter
         a.CheckCriterion.Checked = criterion
@@ -24,7 +24,7 @@ Friend Module Steps
 
     ''' <summary>Step 4 Run; the outputs of an earlier run are removed first so no overwrite is asked.</summary>
     Sub Run4()
-        Dim a = Screen4()
+        Dim a = AnalysisScreen()
         File.Delete(Path.Combine(a.outputPath.Text, a.OutfileName1.Text))
         File.Delete(Path.Combine(a.outputPath.Text, a.OutFileName2.Text))
         Click(a.runButton)
@@ -57,10 +57,10 @@ Friend Module Steps
     End Function
 
     Function Indb() As String
-        Return File.ReadAllText(Path.Combine(Screen4().outputPath.Text, Screen4().OutfileName1.Text))
+        Return File.ReadAllText(Path.Combine(AnalysisScreen().outputPath.Text, AnalysisScreen().OutfileName1.Text))
     End Function
 
     Function Rpt() As String
-        Return File.ReadAllText(Path.Combine(Screen4().outputPath.Text, Screen4().OutFileName2.Text))
+        Return File.ReadAllText(Path.Combine(AnalysisScreen().outputPath.Text, AnalysisScreen().OutFileName2.Text))
     End Function
 End Module
