@@ -112,7 +112,7 @@ errorSubText:
     ''' A control that is not a PictureBox, or that has no image, throws here and is left unchanged.
     ''' </summary>
     Private Sub reSizePicture(ByRef controlObject As Control)
-        Dim p As PictureBox = controlObject ' this accesses the image property
+        Dim p As PictureBox = TryCast(controlObject, PictureBox) ' this accesses the image property
         Dim img As Bitmap
         ' the error handeler is because Braille symbols are often used in label text, which can have the same appearance as a PictureBox
         Try
@@ -121,6 +121,7 @@ errorSubText:
             img = New Bitmap(p.Image)
             ' reassigns its image which forces it to be reshown at a different scale
             p.Image = SizeImage(img, controlObject.Width, controlObject.Height)
+            img.Dispose()
         Catch
         End Try
 
@@ -137,6 +138,7 @@ errorSubText:
         g = Graphics.FromImage(resizedImage)
         g.InterpolationMode = InterpolationMode.HighQualityBicubic
         g.DrawImage(img, 0, 0, width, height)
+        g.Dispose()
 
         Return resizedImage
     End Function
@@ -215,9 +217,10 @@ errorSubText:
             End If
             i += 1
         Loop
-        ' After this message formIndex is still 0, so f is resized from the main window's record.
+        ' After this message f is left as it is: no record of it was made.
         If Not found Then
             MsgBox("ReSizeFormError")
+            Exit Sub
         End If
         With f ' the target form
             .Width = originalSizes(formIndex).width * currentZoomSize
@@ -429,6 +432,8 @@ recurseControlsError:
         originalSizes(0).height = tF.Height
         originalSizes(0).left = tF.Left
         originalSizes(0).top = tF.Top
+        originalSizes(0).fontSize = tF.Font.Size
+        ReDim originalSizes(0).subControls(0)
         ReDim originalSizes(0).widths(tF.Controls.Count - 1)
         ReDim originalSizes(0).heights(tF.Controls.Count - 1)
         ReDim originalSizes(0).lefts(tF.Controls.Count - 1)
@@ -448,7 +453,7 @@ recurseControlsError:
             If Not thisType Is Nothing And thisType.Name <> "IFilter" And thisType.Name <> "IClassFactory" Then
                 Try
 
-                    If thisType.BaseType.ToString = "System.Windows.Forms.Form" Then ' use BaseType to find all forms
+                    If Not thisType.BaseType Is Nothing AndAlso thisType.BaseType.ToString = "System.Windows.Forms.Form" Then ' use BaseType to find all forms
 
                         frm = CType(Activator.CreateInstance(thisType), Form)
                         ' An unnamed form takes its type name so resizeForm can find it by name.
@@ -482,7 +487,7 @@ recurseControlsError:
                                     recurseControls(frm.Controls(i), n)
                                 End If
                             Next
-                            frm = Nothing
+                            frm.Dispose()
                         End If
                     End If
                 Catch ex As Exception

@@ -78,6 +78,7 @@ Public Class reSizeClass
         originalSizes(0).height = Tf.Height
         originalSizes(0).left = Tf.Left
         originalSizes(0).top = Tf.Top
+        originalSizes(0).fontSize = Tf.Font.Size
         ReDim originalSizes(0).widths(0 To Tf.Controls.Count - 1)
         ReDim originalSizes(0).heights(0 To Tf.Controls.Count - 1)
         ReDim originalSizes(0).lefts(0 To Tf.Controls.Count - 1)
@@ -92,7 +93,7 @@ Public Class reSizeClass
         ' Only direct subclasses of Form in the same assembly are recorded. Each is instantiated
         ' to read its designer sizes, so it needs a parameterless constructor.
         For Each thisType In Tf.GetType.Assembly.GetTypes
-            If thisType.BaseType.ToString = "System.Windows.Forms.Form" Then
+            If Not thisType.BaseType Is Nothing AndAlso thisType.BaseType.ToString = "System.Windows.Forms.Form" Then
                 thisForm = Activator.CreateInstance(thisType)
                 If Len(thisForm.Name) = 0 Then
                     thisForm.Name = thisType.Name
@@ -125,7 +126,7 @@ Public Class reSizeClass
                             recurseControls(thisForm.Controls(controlN), formN)
                         End If
                     Next
-                    thisForm = Nothing
+                    thisForm.Dispose()
                 End If
             End If
         Next
@@ -213,8 +214,8 @@ Public Class reSizeClass
             topForm.Controls(i).Top = CInt(originalSizes(0).tops(i) * currentZoomSize)
         Next
         i = 1
-        ' The search starts at 1 because slot 0 is the top window. If no name matches, targetIndex
-        ' stays 0.
+        ' The search starts at 1 because slot 0 is the top window. If no name matches, f is left as
+        ' it is.
         Do While Not xx And i <= UBound(originalSizes)
             If UCase(originalSizes(i).formName) = UCase(f.Name) Then
                 targetIndex = i
@@ -224,6 +225,7 @@ Public Class reSizeClass
         Loop
         If xx = False Then
             MsgBox("Error")
+            Exit Sub
         End If
         f.Width = CInt(originalSizes(targetIndex).width * currentZoomSize)
         f.Height = CInt(originalSizes(targetIndex).height * currentZoomSize)
@@ -236,7 +238,7 @@ Public Class reSizeClass
 
             ' Picture boxes are found by type name. Their image is redrawn from the current image
             ' at the new size, so each zoom resamples the previous result.
-            If InStr(f.Controls(i).ToString, ".PictureBox") > 0 Then
+            If InStr(f.Controls(i).ToString, ".PictureBox") > 0 AndAlso Not CType(f.Controls(i), PictureBox).Image Is Nothing Then
                 pb = f.Controls(i)
                 a = New Bitmap(pb.Image)
                 B = New Bitmap(f.Controls(i).Width, f.Controls(i).Height)
@@ -244,6 +246,8 @@ Public Class reSizeClass
                 ' The image is drawn one pixel wider and taller than the bitmap.
                 G.DrawImage(a, 0, 0, B.Width + 1, B.Height + 1)
                 pb.Image = B
+                G.Dispose()
+                a.Dispose()
             End If
             If f.Controls(i).Controls.Count > 0 Then
                 reSizeSubControls(f.Controls(i), targetIndex, 0)
