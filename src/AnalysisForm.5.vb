@@ -173,6 +173,7 @@ err_handler:
                 ' Fixed-width records may be longer than expectedLength but never shorter.
                 If inputFormat.delimiter = 0 And Len(record_) < inputFormat.expectedLength Then
                     MsgBox("Input data error (without delimiter, record length shorter than expected) at Line: " & lineCtr)
+                    fileReader.Close()
                     Return False
                 End If
 
@@ -192,11 +193,13 @@ err_handler:
                     ' the answers before it.
                     If UBound(chopped) <> 1 Then
                         MsgBox("Criterion score delimited by # expected at line:" & lineCtr)
+                        fileReader.Close()
                         Return False
                     End If
                     record_ = chopped(0)
                     If IsNumeric(chopped(1)) = False Then
                         MsgBox("Numeric criterion score expected at line:" & lineCtr)
+                        fileReader.Close()
                         Return False
                     End If
 
@@ -234,6 +237,7 @@ err_handler:
                 ' reports the record count, not the file line.
                 If inputFormat.delimiter > 0 And (UBound(arr) + 1) <> inputFormat.expectedArraySize Then
                     MsgBox("Error in Input data record with delimiters at record:" & inputFormat.numStudents)
+                    fileReader.Close()
                     Return False
                 End If
 
@@ -243,6 +247,7 @@ err_handler:
                     ' Mid returns past the end of the record.
                     If Len(arr(j)) = 0 Then
                         MsgBox("Error:Null value detected in data record:" & inputFormat.numStudents & vbCrLf & "Missing data need to be represented by a nonalphanumeric character or a space.")
+                        fileReader.Close()
                         Return False
                     End If
                     item = items(j)
@@ -252,10 +257,12 @@ err_handler:
                         If IsNumeric(arr(j)) Then
                             If Val(arr(j)) > items(j).fullRawScore Then
                                 MsgBox("Raw score greater than full score detected at record:" & inputFormat.numStudents & ", Item:" & j + 1)
+                                fileReader.Close()
                                 Return False
                             End If
                             If items(j).itemType = 0 And (Val(arr(j)) < 0 Or Val(arr(j)) > 1) Then
                                 MsgBox("Raw score = 1 or 0 expected for dichotomous scores at record:" & inputFormat.numStudents & ", Item:" & j + 1)
+                                fileReader.Close()
                                 Return False
                             End If
                             ' Worked example with raw=3, fullRawScore=4, weight=2 and
@@ -323,6 +330,7 @@ err_handler:
         Return True
 err_handler:
 888:    MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
+        fileReader.Close()
         Return False
     End Function
 

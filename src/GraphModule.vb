@@ -661,22 +661,22 @@ Module graphModule
             disInd = items(itemNum - 1).disInd / 100
             ' 1.7 is the usual scaling that makes the logistic curve approximate the normal ogive.
             disInd = disInd * 1.7
-            yTemp = 1
+            yTemp = -1
             ' Single steps of 0.1 accumulate rounding, so the last value may fall just short of or
             ' past 3, and the point count may be 60 or 61.
             For theta = -3 To 3 Step 0.1
                 yTemp = yTemp + 1
                 plotY = CInt(x3(0) + (yTemp * scaleX))
-                ' Each curve is 1 / (1 + e^(-a(theta - b))), and a proportion p is drawn 120 * p
-                ' pixels above the axis. With difLev 50 and disInd 40, b is 0.5 and a is 0.68.
-                ' Both curves then pass 0.5 at theta 0.5, drawn 60 pixels above the axis.
+                ' Each curve is 1 / (1 + e^(-a(theta - b))), and a proportion p is drawn 100 * p
+                ' pixels above the axis, as the labels are. With difLev 50 and disInd 40, b is 0.5
+                ' and a is 0.68. Both curves then pass 0.5 at theta 0.5, drawn 50 pixels above the axis.
                 calcProp1 = (1 + eBase ^ (-1 * disInd * (theta - diffLev))) ^ -1
                 calcProp2 = (1 + eBase ^ (-1 * (theta - diffLev))) ^ -1
                 If calcProp2 > maxPlotY Then maxPlotY = calcProp2
                 If calcProp2 < minPlotY Then minPlotY = calcProp2
-                yP2 = CInt(barX1 + spaceX(1) - (120 * calcProp2))
+                yP2 = CInt(barX1 + spaceX(1) - (100 * calcProp2))
                 g.DrawLine(Pens.Black, plotY, yP2, plotY, yP2 + 1)
-                yP2 = CInt(barX1 + spaceX(1) - (120 * calcProp1))
+                yP2 = CInt(barX1 + spaceX(1) - (100 * calcProp1))
                 g.DrawLine(Pens.Red, plotY, yP2, plotY, yP2 + 1)
             Next theta
         Next i

@@ -196,6 +196,7 @@ Module MathModule3
 
                         For q = 0 To inputFormat.nItems - 1
                             item = items(q)
+                            item.quintileOnFlags(c) = 1
                             For i = L1 To L1 + tierFrequencies(p) - 1
                                 item.quintDifs(c) = item.quintDifs(c) + studs(i).itemPercentScores(q)
                             Next

@@ -88,6 +88,8 @@ Public Function getrc(ByVal xc() As Long, ByVal yc() As Long, ByVal counter2 As 
             yt(counter) = yc(i)
         End If
     Next i
+    ReDim Preserve xt(counter)
+    ReDim Preserve yt(counter)
     nsize = UBound(xt, 1)
     'do summations on variables
     n11 = 0
@@ -133,7 +135,7 @@ err_Renamed:
 
 End Function
 
-Sub getPercentile(ByVal startP As Single, ByVal endP As Single, ByVal startIndex As Integer, ByVal endIndex As Integer, ByVal ranks() As Integer)
+Sub getPercentile(ByVal startP As Single, ByVal endP As Single, ByRef startIndex As Integer, ByRef endIndex As Integer, ByVal ranks() As Integer)
     Dim i, itemp, counter As Integer
     Dim tempSingle As Single
     Dim numPoint As Integer
@@ -153,7 +155,7 @@ Sub getPercentile(ByVal startP As Single, ByVal endP As Single, ByVal startIndex
     itemp = CInt(tempSingle)
 
     If tempSingle > itemp Then   'without it, all 50th scores dropped as in IQUEST, Alas, this destroy the percentile concept.
-        endIndex = endIndex + 1
+        endIndex = itemp + 1
     Else
         endIndex = itemp
     End If

@@ -491,9 +491,10 @@ Module ModuleAnalysis
 
         On Error GoTo 888
 
-        ' An empty group prints zeros and returns before any output field is touched, so values
-        ' from earlier calls stay.
+        ' An empty group prints zeros, sets its own percentages to zero and returns.
         If startIndex > endIndex Then
+            If group = 1 Then output.topInteger = 0 : ReDim output.topTemIntegers(26)
+            If group = 3 Then output.bottomInteger = 0
             tierText = tierText & "    0" & "    0"
             For k = 1 To items(itemId).maxChoice
                 If k < 6 Or output.totalAnswerStat(itemId, k) > 0 Or k = _

@@ -92,7 +92,7 @@ Partial Public Class analysisForm
                     Else
                         If (InStr(1, UCase(tempDataLine), "EXAM-NAME") = 1) Then
                             inputFormat.examName = Trim(Mid(tempDataLine, 10))
-                            If Len(tempDataLine) = 0 Then
+                            If Len(inputFormat.examName) = 0 Then
                                 MsgBox("EXMA-NAME empty. ")
                                 fileReader.Close()
                                 Exit Sub
@@ -101,7 +101,7 @@ Partial Public Class analysisForm
                             If (InStr(1, UCase(tempDataLine), "IDS ") = 1) Then
                                 inputFormat.iDsOn = True
                                 inputFormat.iDString = Trim(Mid(tempDataLine, 4))
-                                If (Len(tempDataLine) = 0) Then
+                                If (Len(inputFormat.iDString) = 0) Then
                                     MsgBox("IDS string empty. ")
                                     fileReader.Close()
                                     Exit Sub
@@ -192,6 +192,9 @@ Partial Public Class analysisForm
             End If
             If inputFormat.delimiter = 2 Then
                 tempArray = Split(firstDataLine, "|")
+            End If
+            If inputFormat.delimiter = 3 Then
+                tempArray = Split(firstDataLine, Chr(9))
             End If
             ' With a delimiter, the indentation covers the identifier plus its delimiter. So the
             ' first field must be one character shorter than the blank count: 6 leading blanks
@@ -340,7 +343,7 @@ Partial Public Class analysisForm
                 n = 0
                 ' Upper-cased first so lower-case letter keys pass the A-Z range check.
                 dataArray(i) = UCase(dataArray(i))
-                If (Asc(dataArray(i)) >= 64 And Asc(dataArray(i)) <= 90 And dataRepCombo.SelectedIndex = 0) Then
+                If (Asc(dataArray(i)) >= 65 And Asc(dataArray(i)) <= 90 And dataRepCombo.SelectedIndex = 0) Then
                     inputFormat.numDisItems += 1
                 ElseIf (Val(dataArray(i)) >= 1 And Val(dataArray(i)) <= 26 And dataRepCombo.SelectedIndex = 1) Then
                     inputFormat.numDisItems += 1
@@ -370,7 +373,7 @@ Partial Public Class analysisForm
                 If (IsNumeric(dataArray(i))) Then
                     n = 1
                     inputFormat.numConItems += 1
-                ElseIf (Asc(dataArray(i)) >= 64 And Asc(dataArray(i)) <= 90) Then
+                ElseIf (Asc(dataArray(i)) >= 65 And Asc(dataArray(i)) <= 90) Then
                     n = 0
                     inputFormat.numDisItems += 1
                 Else

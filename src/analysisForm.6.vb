@@ -238,7 +238,7 @@ Partial Public Class analysisForm
 
         ' More than one active item is needed to avoid dividing by zero in n / (n - 1). With 10
         ' items, sum2 = 2 and a variance of 8, the result is 10 / 9 * (1 - 0.25) = 0.833.
-        If outputFormat.variance > 0 And inputFormat.nItemsOn > 1 Then : outputFormat.kr20 = inputFormat.nItemsOn / (inputFormat.nItemsOn - 1) * (1 - sum2 / outputFormat.variance) : Else : outputFormat.kr20 = 0 : End If
+        If outputFormat.rawVariance > 0 And inputFormat.nItemsOn > 1 Then : outputFormat.kr20 = inputFormat.nItemsOn / (inputFormat.nItemsOn - 1) * (1 - sum2 / outputFormat.rawVariance) : Else : outputFormat.kr20 = 0 : End If
         If outputFormat.rawVarianceUnweight > 0 Then : outputFormat.rawVarianceUnweight = outputFormat.rawVarianceUnweight / temSingle : Else : outputFormat.rawVarianceUnweight = 0 : End If
         If outputFormat.rawVarianceUnweight > 0 Then : outputFormat.rawSDUnweight = Math.Sqrt(outputFormat.rawVarianceUnweight) : Else : outputFormat.rawSDUnweight = 0 : End If
         ' changes April 2019
@@ -267,9 +267,9 @@ Partial Public Class analysisForm
         If inputFormat.nConItemsOn > 0 Then
             k1 = inputFormat.nConItemsOn / (inputFormat.nConItemsOn - 1) : ReDim arg1(inputFormat.numStudents - 1)
             For Mi = 0 To inputFormat.numStudents - 1 : arg1(Mi) = studs(Mi).rawTotalScoreUnweightCon : Next
-            ' When the total's getSSVSD value is zero, alpha is not assigned here and keeps
-            ' whatever value outputFormat held before.
-            temSingle = MathModule3.getSSVSD(arg1, 0) : If temSingle <> 0 Then : outputFormat.alpha = k1 * (1 - conVarSum / MathModule3.getSSVSD(arg1, 0)) : End If
+            ' When the total's getSSVSD value is zero, or only one continuous item is on, alpha is
+            ' not assigned here and keeps whatever value outputFormat held before.
+            temSingle = MathModule3.getSSVSD(arg1, 0) : If temSingle <> 0 And inputFormat.nConItemsOn > 1 Then : outputFormat.alpha = k1 * (1 - conVarSum / MathModule3.getSSVSD(arg1, 0)) : End If
             ' use corrected weighted value
             outputFormat.sErrorAlpha = outputFormat.rawSDUnweightCon * Math.Sqrt(1 - outputFormat.alpha)
             If outputFormat.rawMeanUnweightCon = 0 Then
@@ -634,9 +634,9 @@ Partial Public Class analysisForm
                     arra1(indI) = mj + 1
                     indI = indI + 1
                 End If
-                ' A page is drawn after ten active items or at the last item, even if fewer slots
-                ' are filled. Unused slots stay 0 because arra1 is re-created after each page.
-                If indI = 10 Or mj = items.Count - 1 Then
+                ' A page is drawn after ten active items or at the last item, if any slot is
+                ' filled. Unused slots stay 0 because arra1 is re-created after each page.
+                If indI = 10 Or (mj = items.Count - 1 And indI > 0) Then
                     ' page nItemToPlot is full with 10 items or end of active items
                     pic = New PictureBox : plotWidth = 600 : plotHeight = 800
                     pic.Width = plotWidth + 5 : pic.Height = plotHeight
@@ -670,7 +670,7 @@ Partial Public Class analysisForm
                     arra1(indI) = items(mj).itemID
                     indI = indI + 1
                 End If
-                If indI = 10 Or mj = items.Count - 1 Then
+                If indI = 10 Or (mj = items.Count - 1 And indI > 0) Then
                     ' page nItemToPlot is full with 10 items or end of active items
                     pic = New PictureBox : plotWidth = Int(600 * magnifier) : plotHeight = 750 : pic.Width = plotWidth : pic.Height = plotHeight
                     ' This uses the same ten-per-page paging as the quintile plots. The IRT page

@@ -103,7 +103,7 @@ Public Class irtForm
                 For NR_k = 0 To 2
                     SumDeviation(NR_k) = 0
                     For Bound_Ability = 0 To 1
-                        SumDeviation(NR_k) += Math.Abs(studs(Bound_Ability).scores(Item_j) - getPsuccess(ItemParamValues(Item_j) + DeltaForItemParams(NR_k), ItemDiscrimValues(Item_j), Theta_predicted))
+                        SumDeviation(NR_k) += Math.Abs(studs(Bound_Ability).scores(Item_j) - getPsuccess(ItemParamValues(Item_j) + DeltaForItemParams(NR_k), ItemDiscrimValues(Item_j), studs(Bound_Ability).predictedAbility))
                     Next
                 Next
                 ' Pick the shift with the smallest total deviation. Because the comparison is

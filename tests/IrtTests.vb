@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 <Collection("Program")>
 Public Class IrtTests
     <Fact>
-    Sub EstimateThetaOnTheSampleAndRealThetaRanksAbilitiesByItemsRight()
+    Sub EstimateThetaOnTheSampleRealThetaRanksAbilitiesByItemsRightAndCurvesFitTheirAxes()
         Screen.Run(Sub()
                        Browse(Input("irt.txt", Discrete("ABCDA", 4, 3, 2, 1, 3, 2)))
                        Format(1, 0)
@@ -23,6 +23,13 @@ Public Class IrtTests
                        Assert.Equal(6, abilities.Count)
                        Assert.True(abilities(1) > abilities(6), report)
                        Assert.Contains("Item: 5: ", report)
+                       ' The IRT page of item 1: the black curve starts on the -3 tick (x 20) and, at 100 pixels
+                       ' a unit as the labels are drawn, stays under the top of the centre line (y 20).
+                       Dim page As New Drawing.Bitmap(600, 750)
+                       graphModule.drawGraphIRT(Drawing.Graphics.FromImage(page), {1})
+                       Dim black = Function(x As Integer, y As Integer) page.GetPixel(x, y).ToArgb() = Drawing.Color.Black.ToArgb()
+                       Assert.True(Enumerable.Range(60, 59).Any(Function(y) black(20, y)))
+                       Assert.Equal(20, Enumerable.Range(0, 120).First(Function(y) Enumerable.Range(20, 241).Any(Function(x) black(x, y))))
                    End Sub)
     End Sub
 End Class
