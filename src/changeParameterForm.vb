@@ -156,10 +156,10 @@ ErrorHandler:
         Dim tempText As String = splitText(0)
 
         ' Profile field order: tier percent, percentile combo index (0 = quintiles, 1 =
-        ' quartiles), biserial flag, notes flag, then the seven limits exactly as typed. With
+        ' quartiles), biserial flag, notes flag, then the seven limits as applied. With
         ' defaults: "Profile:27,0,0,0,0,100,0,0,0.01,0.1,10".
         Dim parameterText As String = "Profile:" & runFormat.tierPercent & "," & quintileCombo.SelectedIndex & "," & includeBisCombo.SelectedIndex & "," & includeExplainCombo.SelectedIndex
-        parameterText = parameterText & "," & dif0Text.Text & "," & dif1Text.Text & "," & dis0Text.Text & "," & cor0Text.Text & "," & rel0Text.Text & "," & relContText.Text & "," & magnifierText.Text
+        parameterText = parameterText & "," & runFormat.difLevelLimits(0) & "," & runFormat.difLevelLimits(1) & "," & runFormat.disIndexLimits(0) & "," & runFormat.correlationLimits(0) & "," & runFormat.reliability(0) & "," & runFormat.reliabilityCont(0) & "," & runFormat.magnifier
         text = tempText & Chr(30) & parameterText
 
         Dim encryptedtext As String = encrypt(text)

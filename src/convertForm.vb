@@ -219,6 +219,8 @@ errorHandler:
 
         Exit Sub
 errorHandler:
+        If Not sr Is Nothing Then sr.Close()
+        If Not sw Is Nothing Then sw.Close()
         MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod().Name & "::" & Err.Description())
 
 

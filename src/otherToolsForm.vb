@@ -244,6 +244,7 @@ Public Class otherToolsForm
         MsgBox("Export finished.")
         Exit Sub
 888:
+        If Not outFS Is Nothing Then outFS.Close()
         MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
     End Sub
 

@@ -89,6 +89,7 @@ topError:
 
   Private Sub ExamAnalysisToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExamAnalysisToolStripMenuItem.Click
 
+    If Not currentForm Is Nothing Then currentForm.Close()
     currentForm = analysisForm
     analysisForm.MdiParent = Me   'sets form to be embedded into topForm.
     analysisForm.Show()

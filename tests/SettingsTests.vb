@@ -92,14 +92,16 @@ Public Class SettingsTests
                                                                            Dim p = CType(f, changeParameterForm)
                                                                            p.quintileCombo.SelectedIndex = 1
                                                                            p.cor0Text.Text = "0.2"
+                                                                           p.dis0Text.Text = "5,0"
                                                                            Click(p.confirmSaveButton)
                                                                        End Sub)
                                         Click(AnalysisScreen().changeRunButton)
                                         Assert.Equal({"Profile saved."}, Messages)
-                                        Assert.Equal(licence & Chr(30) & "Profile:27,1,0,0,0,100,0,0.2,0.01,0.1,10", SettingsText())
+                                        Assert.Equal(licence & Chr(30) & "Profile:27,1,0,0,0,100,5,0.2,0.01,0.1,10", SettingsText())
                                         Restart()
                                         Assert.Equal(4, runFormat.quintiles)
                                         Assert.Equal(0.2!, runFormat.correlationLimits(0))
+                                        Assert.Equal(5.0!, runFormat.disIndexLimits(0))
                                         Assert.Equal(New Single() {0.25, 0.5, 0.75, 1}, runFormat.unequalPortions)
                                     End Sub)
                    End Sub)

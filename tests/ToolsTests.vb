@@ -82,9 +82,10 @@ Public Class ToolsTests
         Screen.Run(Sub()
                        ' Labels that size themselves to their text follow the font steps of ClassReSize.getChangeFont.
                        Dim sizes = Function() AnalysisScreen().Controls.Cast(Of Control).Select(Function(c) If(c.AutoSize, New Drawing.Rectangle(c.Location, Drawing.Size.Empty), c.Bounds)).ToArray()
-                       ' Back from Convert Data by the menu, the first zoom records the main window with its child screens.
+                       ' Back from Convert Data by the menu, the analysis screen is the only one open.
                        Menu(Forms.topForm.ConvertDataToolStripMenuItem)
                        Menu(Forms.topForm.ExamAnalysisToolStripMenuItem)
+                       Assert.Equal({Forms.analysisForm}, Forms.topForm.MdiChildren)
                        Dim before = sizes()
                        Menu(Forms.topForm.X15ToolStripMenuItem)
                        Assert.Equal(CInt(before(0).Width * 1.5), AnalysisScreen().Controls(0).Width)
