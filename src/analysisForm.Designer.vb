@@ -54,7 +54,7 @@ Partial Class analysisForm
     Friend WithEvents unequalLabel As System.Windows.Forms.Label
     Friend WithEvents changeRunButton As System.Windows.Forms.Button
     Friend WithEvents IRTCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents irtButton As System.Windows.Forms.Button
     Friend WithEvents graphList As System.Windows.Forms.ListBox
     Friend WithEvents plotbgColorCombo As System.Windows.Forms.ComboBox
     Friend WithEvents Label10 As System.Windows.Forms.Label

@@ -56,7 +56,7 @@ Partial Class analysisForm
         Me.messageLabel = New System.Windows.Forms.Label
         Me.PictureBox2 = New System.Windows.Forms.PictureBox
         Me.gotoButton = New System.Windows.Forms.Button
-        Me.Button2 = New System.Windows.Forms.Button
+        Me.irtButton = New System.Windows.Forms.Button
         Me.changeRunButton = New System.Windows.Forms.Button
         Me.exitButton = New System.Windows.Forms.Button
         Me.changePathButton = New System.Windows.Forms.Button
@@ -619,19 +619,19 @@ Partial Class analysisForm
         Me.gotoButton.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.gotoButton.UseVisualStyleBackColor = False
         '
-        'Button2
+        'irtButton
         '
-        Me.Button2.BackColor = System.Drawing.SystemColors.Control
-        Me.Button2.Image = CType(resources.GetObject("Button2.Image"), System.Drawing.Image)
-        Me.Button2.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.Button2.Location = New System.Drawing.Point(710, 438)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(60, 32)
-        Me.Button2.TabIndex = 35
-        Me.Button2.Text = "IRT"
-        Me.Button2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.Button2.UseVisualStyleBackColor = False
-        Me.Button2.Visible = False
+        Me.irtButton.BackColor = System.Drawing.SystemColors.Control
+        Me.irtButton.Image = CType(resources.GetObject("irtButton.Image"), System.Drawing.Image)
+        Me.irtButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.irtButton.Location = New System.Drawing.Point(710, 438)
+        Me.irtButton.Name = "irtButton"
+        Me.irtButton.Size = New System.Drawing.Size(60, 32)
+        Me.irtButton.TabIndex = 35
+        Me.irtButton.Text = "IRT"
+        Me.irtButton.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.irtButton.UseVisualStyleBackColor = False
+        Me.irtButton.Visible = False
         '
         'changeRunButton
         '
@@ -815,7 +815,7 @@ Partial Class analysisForm
         Me.Controls.Add(Me.messageLabel)
         Me.Controls.Add(Me.CheckCriterion)
         Me.Controls.Add(Me.Panel1)
-        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.irtButton)
         Me.Controls.Add(Me.changeRunButton)
         Me.Controls.Add(Me.unequalLabel)
         Me.Controls.Add(Me.Label24)

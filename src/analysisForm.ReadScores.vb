@@ -87,7 +87,7 @@ err_handler:
     End Sub
 
     ' IRT screen; the button stays hidden as the designer sets it.
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub irtButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles irtButton.Click
         On Error GoTo err_handler
         irtForm.ShowDialog()
         Exit Sub

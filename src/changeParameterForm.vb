@@ -1,7 +1,7 @@
 Imports System.IO
 Public Class changeParameterForm
     Dim magnifier As Single = 10
-    Private Sub otherRunForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub changeParameterForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The flag value is used as the index, so 0 means No and 1 means Yes.
         includeBisCombo.SelectedIndex = runFormat.includeBiser
         includeExplainCombo.SelectedIndex = runFormat.includeExplain
@@ -178,7 +178,7 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub exitCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
+    Private Sub exitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
         Me.Close()
         Me.Dispose()
     End Sub

@@ -89,7 +89,7 @@ Public Class changeSelected
     ''' <summary>
     ''' Closes without saving, so every onFlag keeps its old value.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles quitButton.Click
+    Private Sub quitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles quitButton.Click
         Me.Close()      'dispose the window
     End Sub
 End Class

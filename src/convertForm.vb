@@ -21,7 +21,7 @@ Public Class convertForm
 
     End Sub
 
-    Private Sub browseCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles browseButton.Click
+    Private Sub browseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles browseButton.Click
         On Error GoTo errorHandler
 
         inputFileLabel.Text = getFileName()
@@ -226,7 +226,7 @@ errorHandler:
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles readInputButton.Click
+    Private Sub readInputButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles readInputButton.Click
         On Error GoTo errorHandler
 
         If Len(Trim(inputFileLabel.Text)) = 0 Then
@@ -240,7 +240,7 @@ errorHandler:
         MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod().Name & "::" & Err.Description())
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles readOutFileButton.Click
+    Private Sub readOutFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles readOutFileButton.Click
         On Error GoTo errorHandler
 
         If Len(Trim(finalOutputFileName.Text)) = 0 Then
@@ -254,7 +254,7 @@ errorHandler:
         MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod().Name & "::" & Err.Description())
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
+    Private Sub exitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
         Me.Close()
         My.Forms.topForm.ExamAnalysisToolStripMenuItem.PerformClick()
     End Sub

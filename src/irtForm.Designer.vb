@@ -23,7 +23,7 @@ Partial Class irtForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.exitButton = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.estimateButton = New System.Windows.Forms.Button()
         Me.realButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -38,16 +38,16 @@ Partial Class irtForm
         Me.exitButton.Text = "Exit"
         Me.exitButton.UseVisualStyleBackColor = True
         '
-        'Button2
+        'estimateButton
         '
-        Me.Button2.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button2.ForeColor = System.Drawing.Color.Navy
-        Me.Button2.Location = New System.Drawing.Point(98, 140)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(112, 47)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "Estimate Theta"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.estimateButton.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.estimateButton.ForeColor = System.Drawing.Color.Navy
+        Me.estimateButton.Location = New System.Drawing.Point(98, 140)
+        Me.estimateButton.Name = "estimateButton"
+        Me.estimateButton.Size = New System.Drawing.Size(112, 47)
+        Me.estimateButton.TabIndex = 1
+        Me.estimateButton.Text = "Estimate Theta"
+        Me.estimateButton.UseVisualStyleBackColor = True
         '
         'realButton
         '
@@ -66,7 +66,7 @@ Partial Class irtForm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(312, 326)
         Me.Controls.Add(Me.realButton)
-        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.estimateButton)
         Me.Controls.Add(Me.exitButton)
         Me.Name = "irtForm"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
@@ -75,6 +75,6 @@ Partial Class irtForm
 
     End Sub
     Friend WithEvents exitButton As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents estimateButton As System.Windows.Forms.Button
     Friend WithEvents realButton As System.Windows.Forms.Button
 End Class

@@ -12,7 +12,7 @@ Public Class irtForm
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub estimateButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles estimateButton.Click
         Dim Theta_predicted As Single = 1
         Dim Point_biserial_corrected As Boolean = False
         Dim Estimate_Ability As String
@@ -243,7 +243,7 @@ Public Class irtForm
         MsgBox(Estimate_Ability)
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles exitButton.Click
+    Private Sub exitButton_Click(sender As System.Object, e As System.EventArgs) Handles exitButton.Click
         Me.Close()
     End Sub
 End Class

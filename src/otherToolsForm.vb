@@ -64,7 +64,7 @@ Public Class otherToolsForm
         MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
     End Sub
 
-    Private Sub changePath_Click(sender As Object, e As EventArgs) Handles changePathButton.Click
+    Private Sub changePathButton_Click(sender As Object, e As EventArgs) Handles changePathButton.Click
         Dim tempString As String
         On Error GoTo 888
         FolderBrowserDialog1.SelectedPath = pathText.Text

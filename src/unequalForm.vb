@@ -4,7 +4,7 @@ Public Class unequalForm
     Dim numIntervals As Integer, counter As Integer, upperLimitTexts() As TextBox, uLimitLabels() As Label
     Dim upperLimits() As Single, mode As Integer, begin As Boolean = True
     Dim upperLimitLabel As Label
-    Private Sub Form_Load() Handles MyBase.Load
+    Private Sub unequalForm_Load() Handles MyBase.Load
         ''' <summary>
         ''' Form Load subroutine populates necessary components and checks screen 
         ''' resolution.
@@ -165,7 +165,7 @@ Public Class unequalForm
 888:
         MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
     End Sub
-    Private Sub exitCmd_Click(sender As System.Object, e As System.EventArgs) Handles exitButton.Click
+    Private Sub exitButton_Click(sender As System.Object, e As System.EventArgs) Handles exitButton.Click
         ''' <summary>
         ''' Procedure sets cancels all user changes and closes the form
         ''' </summary>

@@ -53,9 +53,9 @@ Public Class ButtonTests
                                               shown = True
                                               Click(CType(f, irtForm).exitButton)
                                           End Sub)
-                       Click(AnalysisScreen().Button2)
+                       Click(AnalysisScreen().irtButton)
                        Assert.True(shown)
-                       Assert.False(AnalysisScreen().Button2.Visible)
+                       Assert.False(AnalysisScreen().irtButton.Visible)
                    End Sub)
     End Sub
 
