@@ -267,10 +267,10 @@ Module MathModule3
         Dim GT As Single
         Dim quintileTable(,) As Single
         Dim quintileLine() As Single
-        Dim Rion() As Single
-        Dim Roint() As Single
-        Dim Gelation() As Integer
-        Dim ion As Integer
+        Dim binScores() As Single
+        Dim binTotals() As Single
+        Dim binCounts() As Integer
+        Dim nq As Integer
         Dim pct As Single
         Dim n As Integer
         Dim aScale As Single
@@ -282,10 +282,10 @@ Module MathModule3
         ReDim TS(0 To inputFormat.numStudents - 1)
 
         n = inputFormat.numStudents
-        ion = runFormat.quintiles
-        ReDim quintileTable(0 To inputFormat.nItems - 1, 0 To ion - 1)
-        ReDim quintileLine(0 To ion - 1)
-        If ion = 5 Then
+        nq = runFormat.quintiles
+        ReDim quintileTable(0 To inputFormat.nItems - 1, 0 To nq - 1)
+        ReDim quintileLine(0 To nq - 1)
+        If nq = 5 Then
             quintileLine(0) = 0.2
             quintileLine(1) = 0.4
             quintileLine(2) = 0.6
@@ -331,29 +331,30 @@ Module MathModule3
         'get bar location locations -- where to chop (bins), this tells the frequency
         'intitialize variables
 
-        ReDim Gelation(0)
-        ' Gelation counts students per distinct score, Rion holds that score and Roint sums the
-        ' bin's rounded percent totals. All three grow together, so one index addresses one bin.
+        ReDim binCounts(0)
+        ' binCounts counts students per distinct score, binScores holds that score and binTotals
+        ' sums the bin's rounded percent totals. All three grow together, so one index addresses
+        ' one bin.
         ' With no students, OS(0) fails and the handler shows a message.
-        Gelation(0) = 1
-        ReDim Rion(0)
-        Rion(0) = OS(0)
+        binCounts(0) = 1
+        ReDim binScores(0)
+        binScores(0) = OS(0)
 
-        ReDim Roint(0)
-        Roint(0) = OT(0)
+        ReDim binTotals(0)
+        binTotals(0) = OT(0)
 
 
         For a = 1 To n - 1
             If OS(a) > OS(a - 1) Then
-                ReDim Preserve Gelation(UBound(Gelation) + 1)
-                ReDim Preserve Rion(UBound(Rion) + 1)
-                ReDim Preserve Roint(UBound(Roint) + 1)
-                Gelation(UBound(Gelation)) = 1
-                Rion(UBound(Rion)) = OS(a)
-                Roint(UBound(Roint)) = OT(a)
+                ReDim Preserve binCounts(UBound(binCounts) + 1)
+                ReDim Preserve binScores(UBound(binScores) + 1)
+                ReDim Preserve binTotals(UBound(binTotals) + 1)
+                binCounts(UBound(binCounts)) = 1
+                binScores(UBound(binScores)) = OS(a)
+                binTotals(UBound(binTotals)) = OT(a)
             Else
-                Gelation(UBound(Gelation)) = Gelation(UBound(Gelation)) + 1
-                Roint(UBound(Roint)) = Roint(UBound(Roint)) + OT(a)
+                binCounts(UBound(binCounts)) = binCounts(UBound(binCounts)) + 1
+                binTotals(UBound(binTotals)) = binTotals(UBound(binTotals)) + OT(a)
             End If
         Next
 
@@ -367,46 +368,46 @@ Module MathModule3
 
         sum = 0
         pct = 0
-        ReDim TS(0 To ion - 1)
+        ReDim TS(0 To nq - 1)
         Grp = 0
         a = 0
         b = 0
         c = 0
 
-        Do Until b > UBound(Gelation)
+        Do Until b > UBound(binCounts)
             If (sum / n) > quintileLine(Grp) Then
                 Grp = Grp + 1
             Else
-                pct = (sum + Gelation(b)) / n
+                pct = (sum + binCounts(b)) / n
 
 
                 If Math.Round(pct, 4) <= Math.Round(quintileLine(Grp), 4) Then
-                    TS(Grp) = TS(Grp) + Gelation(b)
+                    TS(Grp) = TS(Grp) + binCounts(b)
                     If item.quintileOnFlags(Grp) = 0 Then
                         item.quintileOnFlags(Grp) = 1
                     End If
                     'added 12 march:  store in the score as the upper bound
-                    If item.quintileUppers(Grp) < Rion(b) Then
+                    If item.quintileUppers(Grp) < binScores(b) Then
                         ' Upper bounds are only ever raised here, so quintileUppers must start
                         ' below every score. fTierQuintCont relies on these bounds to place
                         ' students.
-                        item.quintileUppers(Grp) = Rion(b)
+                        item.quintileUppers(Grp) = binScores(b)
                     End If
-                    item.testScoreMean(Grp) = item.testScoreMean(Grp) + Roint(b)
-                    sum = sum + Gelation(b)
+                    item.testScoreMean(Grp) = item.testScoreMean(Grp) + binTotals(b)
+                    sum = sum + binCounts(b)
                     b = b + 1
                 Else
-                    If Math.Round((sum + (0.5 * Gelation(b))) / n, 4) <= Math.Round(quintileLine(Grp), 4) Then
-                        TS(Grp) = TS(Grp) + Gelation(b)
+                    If Math.Round((sum + (0.5 * binCounts(b))) / n, 4) <= Math.Round(quintileLine(Grp), 4) Then
+                        TS(Grp) = TS(Grp) + binCounts(b)
                         If item.quintileOnFlags(Grp) = 0 Then
                             item.quintileOnFlags(Grp) = 1
                         End If
                         'added 12 march:  store in the score as the upper bound
-                        If item.quintileUppers(Grp) < Rion(b) Then
-                            item.quintileUppers(Grp) = Rion(b)
+                        If item.quintileUppers(Grp) < binScores(b) Then
+                            item.quintileUppers(Grp) = binScores(b)
                         End If
-                        item.testScoreMean(Grp) = item.testScoreMean(Grp) + Roint(b)
-                        sum = sum + Gelation(b)
+                        item.testScoreMean(Grp) = item.testScoreMean(Grp) + binTotals(b)
+                        sum = sum + binCounts(b)
                         b = b + 1
                     Else
                         Grp = Grp + 1
@@ -415,7 +416,7 @@ Module MathModule3
             End If
         Loop
 
-        For i = 0 To ion - 1
+        For i = 0 To nq - 1
             ' Share of all students, rounded: 7 of 30 gives 23.
             output.quintiles(itemId, i) = Math.Round((((TS(i) / n) * 100)), 0)
             If TS(i) > 0 Then
@@ -601,9 +602,9 @@ Module MathModule3
         Dim sd As Single
         Dim a As Integer, b As Integer, c As Integer
         Dim Sum As Integer, Grp As Integer
-        Dim Rion() As Single
-        Dim Roint() As Single
-        Dim Gelation() As Integer
+        Dim binScores() As Single
+        Dim totals() As Single
+        Dim binCounts() As Integer
         Dim accumScores() As Single
         Dim pct As Single
         Dim p As Integer, temp As Single
@@ -621,8 +622,8 @@ Module MathModule3
         nStudents = endIndex - startIndex + 1
 
         ReDim s(0 To endIndex - startIndex)
-        ReDim Roint(0 To endIndex - startIndex)
-        ReDim Gelation(0 To endIndex - startIndex)
+        ReDim totals(0 To endIndex - startIndex)
+        ReDim binCounts(0 To endIndex - startIndex)
 
         ReDim portions(0 To runFormat.numUnequalGroup - 1)
         For p = 0 To runFormat.numUnequalGroup - 1
@@ -725,7 +726,7 @@ Module MathModule3
                     s(id) = studs(p).percentageScores(itemId)
                 End If
             End If
-            Roint(id) = Math.Round(studs(p).percentTotalScore, 2)
+            totals(id) = Math.Round(studs(p).percentTotalScore, 2)
             id = id + 1
         Next
 
@@ -736,32 +737,32 @@ Module MathModule3
                     s(b) = s(a)
                     s(a) = temp
 
-                    temp = Roint(a)
-                    Roint(a) = Roint(b)
-                    Roint(b) = temp
+                    temp = totals(a)
+                    totals(a) = totals(b)
+                    totals(b) = temp
                 End If
             Next
         Next
 
-        ReDim Gelation(0)
-        Gelation(0) = 1
-        ReDim Rion(0)
-        Rion(0) = s(0)
+        ReDim binCounts(0)
+        binCounts(0) = 1
+        ReDim binScores(0)
+        binScores(0) = s(0)
 
         ReDim accumScores(0)
-        accumScores(0) = Roint(0)
+        accumScores(0) = totals(0)
 
         For a = 1 To nStudents - 1
             If s(a) > s(a - 1) Then
-                ReDim Preserve Gelation(UBound(Gelation) + 1)
-                ReDim Preserve Rion(UBound(Rion) + 1)
+                ReDim Preserve binCounts(UBound(binCounts) + 1)
+                ReDim Preserve binScores(UBound(binScores) + 1)
                 ReDim Preserve accumScores(UBound(accumScores) + 1)
-                Gelation(UBound(Gelation)) = 1
-                Rion(UBound(Rion)) = s(a)
-                accumScores(UBound(accumScores)) = Roint(a)
+                binCounts(UBound(binCounts)) = 1
+                binScores(UBound(binScores)) = s(a)
+                accumScores(UBound(accumScores)) = totals(a)
             Else
-                Gelation(UBound(Gelation)) = Gelation(UBound(Gelation)) + 1
-                accumScores(UBound(accumScores)) = accumScores(UBound(accumScores)) + Roint(a)
+                binCounts(UBound(binCounts)) = binCounts(UBound(binCounts)) + 1
+                accumScores(UBound(accumScores)) = accumScores(UBound(accumScores)) + totals(a)
             End If
         Next
 
@@ -777,7 +778,7 @@ Module MathModule3
         b = 0
         c = 0
 
-        Do Until b > UBound(Gelation)
+        Do Until b > UBound(binCounts)
             ' In this path portions are cumulative shares of students from 0 to 1, not the
             ' percents used in mode 1. The last portion must reach 1, or Grp runs past the final
             ' group and the handler fires.
@@ -785,35 +786,35 @@ Module MathModule3
                 Grp = Grp + 1
             Else
 
-                pct = (sum + Gelation(b)) / nStudents
+                pct = (sum + binCounts(b)) / nStudents
 
 
                 'what if my lower lands exactly at threshold?
                 If Math.Round(pct, 4) <= Math.Round(portions(Grp), 4) Then
-                    groupFreqs(Grp) = groupFreqs(Grp) + Gelation(b)
+                    groupFreqs(Grp) = groupFreqs(Grp) + binCounts(b)
                     If item.groupOnFlags(Grp) = 0 Then
                         item.groupOnFlags(Grp) = 1
                     End If
-                    If item.groupUpperBounds(Grp) < Rion(b) Then
-                        item.groupUpperBounds(Grp) = Rion(b)
+                    If item.groupUpperBounds(Grp) < binScores(b) Then
+                        item.groupUpperBounds(Grp) = binScores(b)
                     End If
                     item.groupTestScoreMean(Grp) = item.groupTestScoreMean(Grp) + accumScores(b)
-                    sum = sum + Gelation(b)
+                    sum = sum + binCounts(b)
                     b = b + 1
                 Else 'check to see if adding half of the adjacent bin will bring us under the threshold
 
                     ' Same half-bin rule as findQuintilesINDB: a bin whose middle student is at or
                     ' under the line joins whole.
-                    If Math.Round((sum + (0.5 * Gelation(b))) / nStudents, 4) <= Math.Round(portions(Grp), 4) Then
-                        groupFreqs(Grp) = groupFreqs(Grp) + Gelation(b)
+                    If Math.Round((sum + (0.5 * binCounts(b))) / nStudents, 4) <= Math.Round(portions(Grp), 4) Then
+                        groupFreqs(Grp) = groupFreqs(Grp) + binCounts(b)
                         If item.groupOnFlags(Grp) = 0 Then
                             item.groupOnFlags(Grp) = 1
                         End If
-                        If item.groupUpperBounds(Grp) < Rion(b) Then
-                            item.groupUpperBounds(Grp) = Rion(b)
+                        If item.groupUpperBounds(Grp) < binScores(b) Then
+                            item.groupUpperBounds(Grp) = binScores(b)
                         End If
                         item.groupTestScoreMean(Grp) = item.groupTestScoreMean(Grp) + accumScores(b)
-                        sum = sum + Gelation(b)
+                        sum = sum + binCounts(b)
                         b = b + 1
                     Else
                         Grp = Grp + 1 'slide onto next group
