@@ -7,7 +7,7 @@ Partial Public Class analysisForm
         Dim vi, Mi, mj As Integer
         Dim passCount As Integer
         Dim halfToggle As Integer
-        Dim k1, product, h, coef1, coef2, sum1, sum2, conVarSum, unweightSum, covCoef, coef3, smallZ, tba, tbb As Single
+        Dim k1, rawSum, dev, unweightDev, disDev, sum1, sum2, conVarSum, unweightSum, covCoef, rawDev, tally, unweightDisSum, unweightConSum As Single
         Dim arg3() As String
         Dim fPath1, fPath2 As String
         Dim arg1(), arg2() As Single
@@ -154,28 +154,28 @@ Partial Public Class analysisForm
                 items(vi) = item
             End If
         Next
-        product = 0
-        smallZ = 0
+        rawSum = 0
+        tally = 0
         unweightSum = 0
         For Mi = 0 To inputFormat.numStudents - 1
-            smallZ = smallZ + studs(Mi).percentTotalScore
-            product = product + studs(Mi).rawTotalScore
+            tally = tally + studs(Mi).percentTotalScore
+            rawSum = rawSum + studs(Mi).rawTotalScore
             unweightSum = unweightSum + studs(Mi).rawTotalScoreUnweight
-            tba = tba + studs(Mi).rawTotalScoreUnweightDis
-            tbb = tbb + studs(Mi).rawTotalScoreUnweightCon
+            unweightDisSum = unweightDisSum + studs(Mi).rawTotalScoreUnweightDis
+            unweightConSum = unweightConSum + studs(Mi).rawTotalScoreUnweightCon
         Next
         outputFormat.variance = 0 : outputFormat.rawVariance = 0
         outputFormat.rawVarianceUnweight = 0
         ' total score unweight separate for dichto and contin - added April 2019
         outputFormat.rawVarianceUnweightDis = 0 : outputFormat.rawVarianceUnweightCon = 0
 
-        If smallZ > 0 Then
-            outputFormat.mean = smallZ / inputFormat.numStudents
+        If tally > 0 Then
+            outputFormat.mean = tally / inputFormat.numStudents
         Else
             outputFormat.mean = 0
         End If
-        If product > 0 Then
-            outputFormat.rawMean = product / inputFormat.numStudents
+        If rawSum > 0 Then
+            outputFormat.rawMean = rawSum / inputFormat.numStudents
         Else
             outputFormat.rawMean = 0
         End If
@@ -185,31 +185,31 @@ Partial Public Class analysisForm
             outputFormat.rawMeanUnweight = 0
         End If
         ' total score unweight separate for dichto and contin - added April 2019
-        If tbb > 0 Then
-            outputFormat.rawMeanUnweightCon = tbb / inputFormat.numStudents
+        If unweightConSum > 0 Then
+            outputFormat.rawMeanUnweightCon = unweightConSum / inputFormat.numStudents
         Else
             outputFormat.rawMeanUnweightCon = 0
         End If
         ' total score unweight separate for dichto and contin - added April 2019
-        If tba > 0 Then
-            outputFormat.rawMeanUnweightDis = tba / inputFormat.numStudents
+        If unweightDisSum > 0 Then
+            outputFormat.rawMeanUnweightDis = unweightDisSum / inputFormat.numStudents
         Else
             outputFormat.rawMeanUnweightDis = 0
         End If
         ' Deviations are taken from the unrounded means, and the variances are divided by N, not N
         ' - 1. Totals of 60 and 80 give a mean of 70, a variance of 100 and an SD of 10.
         For Mi = 0 To inputFormat.numStudents - 1
-            h = studs(Mi).percentTotalScore - outputFormat.mean
-            outputFormat.variance = outputFormat.variance + h * h
-            coef3 = studs(Mi).rawTotalScore - outputFormat.rawMean
-            outputFormat.rawVariance = outputFormat.rawVariance + coef3 * coef3
-            coef1 = studs(Mi).rawTotalScoreUnweight - outputFormat.rawMeanUnweight
-            outputFormat.rawVarianceUnweight = outputFormat.rawVarianceUnweight + coef1 * coef1
+            dev = studs(Mi).percentTotalScore - outputFormat.mean
+            outputFormat.variance = outputFormat.variance + dev * dev
+            rawDev = studs(Mi).rawTotalScore - outputFormat.rawMean
+            outputFormat.rawVariance = outputFormat.rawVariance + rawDev * rawDev
+            unweightDev = studs(Mi).rawTotalScoreUnweight - outputFormat.rawMeanUnweight
+            outputFormat.rawVarianceUnweight = outputFormat.rawVarianceUnweight + unweightDev * unweightDev
             ' changes April 2019
-            coef2 = studs(Mi).rawTotalScoreUnweightDis - outputFormat.rawMeanUnweightDis
-            outputFormat.rawVarianceUnweightDis = outputFormat.rawVarianceUnweightDis + coef2 * coef2
-            h = studs(Mi).rawTotalScoreUnweightCon - outputFormat.rawMeanUnweightCon
-            outputFormat.rawVarianceUnweightCon = outputFormat.rawVarianceUnweightCon + h * h
+            disDev = studs(Mi).rawTotalScoreUnweightDis - outputFormat.rawMeanUnweightDis
+            outputFormat.rawVarianceUnweightDis = outputFormat.rawVarianceUnweightDis + disDev * disDev
+            dev = studs(Mi).rawTotalScoreUnweightCon - outputFormat.rawMeanUnweightCon
+            outputFormat.rawVarianceUnweightCon = outputFormat.rawVarianceUnweightCon + dev * dev
         Next
         inputFormat.nItemsOn = 0 : inputFormat.nDisItemsOn = 0 : inputFormat.nConItemsOn = 0
         For vi = 0 To inputFormat.nItems - 1
@@ -315,13 +315,13 @@ Partial Public Class analysisForm
         Next
         ' Ranks are dense: ties share a rank and the next lower total gets the next number, so
         ' totals 90, 90, 80 rank 1, 1, 2. This relies on the descending sort just above, and
-        ' smallZ is reused as the rank counter.
-        smallZ = 1 : studs(0).rank = 1 : outputFormat.classAverage = studs(0).percentTotalScore
+        ' tally is reused as the rank counter.
+        tally = 1 : studs(0).rank = 1 : outputFormat.classAverage = studs(0).percentTotalScore
         For Mi = 1 To studs.Count - 1
             If studs(Mi).percentTotalScore < studs(Mi - 1).percentTotalScore Then
-                smallZ = smallZ + 1
+                tally = tally + 1
             End If
-            studs(Mi).rank = smallZ : outputFormat.classAverage = outputFormat.classAverage + studs(Mi).percentTotalScore
+            studs(Mi).rank = tally : outputFormat.classAverage = outputFormat.classAverage + studs(Mi).percentTotalScore
         Next
         ' The class average is rounded to a whole number, while mean goes through roundup.
         outputFormat.classAverage = Math.Round(outputFormat.classAverage / inputFormat.numStudents, 0)
@@ -496,8 +496,8 @@ Partial Public Class analysisForm
         Dim nBars As Integer = 15
         Dim nplots, plotWidth, plotHeight, j2 As Integer
         Dim nbmax As Single
-        Dim pesoString1, pesoString2, indString1, indString2 As String
-        Dim tbf, tbg As String
+        Dim fullX, fullY, negativeX, negativeY As String
+        Dim zeroX, zeroY As String
         Dim myGraphics As Graphics
         Dim magnifier As Single
         ' Size choice 1 scales every plot by 1.5, but the IRT page scales its width only.
@@ -565,8 +565,8 @@ Partial Public Class analysisForm
                         myGraphics.Clear(Color.White)
                     End If
                 End If
-                indString2 = "" : indString1 = "" : tbf = "" : tbg = "" : pesoString1 = "" : pesoString2 = ""
-                Call graphModule.drawGraph1(graphList.SelectedIndices(nplots), myGraphics, magnifier, plotWidth, plotHeight, indString1, indString2, tbf, tbg, pesoString1, pesoString2, array1, j2, CInt(nBars * magnifier))
+                negativeY = "" : negativeX = "" : zeroX = "" : zeroY = "" : fullX = "" : fullY = ""
+                Call graphModule.drawGraph1(graphList.SelectedIndices(nplots), myGraphics, magnifier, plotWidth, plotHeight, negativeX, negativeY, zeroX, zeroY, fullX, fullY, array1, j2, CInt(nBars * magnifier))
 
                 ' The bitmap reaches the RTF through the clipboard and RichTextBox.Paste, which
                 ' replaces whatever the user had on the clipboard.
@@ -579,16 +579,16 @@ Partial Public Class analysisForm
                 If graphList.SelectedIndices(nplots) > 0 Then
                     ' \fs18 sets 9-point text, since RTF font size is given in half-points, for
                     ' the legend lines drawGraph1 fills in. Selection 0 gets no legend.
-                    If Len(indString2) > 0 Then : indString2 = "{\fs18 " & indString2 & " \par }" : End If
-                    If Len(indString1) > 0 Then : indString1 = "{\fs18 " & indString1 & " \par }" : End If
-                    If Len(tbf) > 0 Then : tbf = "{\fs18 " & tbf & " \par }" : End If
-                    If Len(tbg) > 0 Then : tbg = "{\fs18 " & tbg & " \par }" : End If
-                    If Len(pesoString1) > 0 Then : pesoString1 = "{\fs18 " & pesoString1 & " \par }" : End If
-                    If Len(pesoString2) > 0 Then : pesoString2 = "{\fs18 " & pesoString2 & " \par }" : End If
+                    If Len(negativeY) > 0 Then : negativeY = "{\fs18 " & negativeY & " \par }" : End If
+                    If Len(negativeX) > 0 Then : negativeX = "{\fs18 " & negativeX & " \par }" : End If
+                    If Len(zeroX) > 0 Then : zeroX = "{\fs18 " & zeroX & " \par }" : End If
+                    If Len(zeroY) > 0 Then : zeroY = "{\fs18 " & zeroY & " \par }" : End If
+                    If Len(fullX) > 0 Then : fullX = "{\fs18 " & fullX & " \par }" : End If
+                    If Len(fullY) > 0 Then : fullY = "{\fs18 " & fullY & " \par }" : End If
                     ' Each section wraps the whole report so far in a new "{\rtf ... }" group and
                     ' appends the RichTextBox's own RTF document, so the file is a chain of nested
                     ' groups.
-                    outputStringGraph = "{\rtf " & outputStringGraph & richTextBox1.Rtf & " \par " & indString1 & indString2 & tbf & pesoString1 & tbg & pesoString2 & " \par } "
+                    outputStringGraph = "{\rtf " & outputStringGraph & richTextBox1.Rtf & " \par " & negativeX & negativeY & zeroX & fullX & zeroY & fullY & " \par } "
                 Else
                     outputStringGraph = "{\rtf " & outputStringGraph & richTextBox1.Rtf & " \par } "
                 End If
@@ -626,17 +626,17 @@ Partial Public Class analysisForm
         End If
 
         If difQuinCheck.Checked And inputFormat.numStudents >= 15 Then
-            Dim arra1(9) As Integer ' to select ten item to plot to a page
-            Dim indI As Integer = 0
+            Dim itemIds(9) As Integer ' to select ten item to plot to a page
+            Dim nItemToPlot As Integer = 0
             For mj = 0 To items.Count - 1
                 If items(mj).onFlag = 1 Then
                     ' The page array holds 1-based item positions, as drawGraph2 reads them.
-                    arra1(indI) = mj + 1
-                    indI = indI + 1
+                    itemIds(nItemToPlot) = mj + 1
+                    nItemToPlot = nItemToPlot + 1
                 End If
                 ' A page is drawn after ten active items or at the last item, if any slot is
-                ' filled. Unused slots stay 0 because arra1 is re-created after each page.
-                If indI = 10 Or (mj = items.Count - 1 And indI > 0) Then
+                ' filled. Unused slots stay 0 because itemIds is re-created after each page.
+                If nItemToPlot = 10 Or (mj = items.Count - 1 And nItemToPlot > 0) Then
                     ' page nItemToPlot is full with 10 items or end of active items
                     pic = New PictureBox : plotWidth = 600 : plotHeight = 800
                     pic.Width = plotWidth + 5 : pic.Height = plotHeight
@@ -651,26 +651,26 @@ Partial Public Class analysisForm
                             myGraphics.Clear(Color.White)
                         End If
                     End If
-                    Call graphModule.drawGraph2(myGraphics, arra1)
+                    Call graphModule.drawGraph2(myGraphics, itemIds)
                     Clipboard.Clear()
                     Clipboard.SetDataObject(pic.Image)
                     richTextBox1.SelectionStart = richTextBox1.Text.Length : richTextBox1.SelectionLength = 0 : richTextBox1.Paste()
                     outputStringGraph = "{\rtf " & outputStringGraph & richTextBox1.Rtf & " \par } "
-                    richTextBox1.Text = "" : indI = 0 : ReDim arra1(9)
+                    richTextBox1.Text = "" : nItemToPlot = 0 : ReDim itemIds(9)
                 End If
             Next
         End If
 
 
         If IRTCheck.Checked Then
-            Dim arra1(9) As Integer ' to select ten item to plot to a page
-            Dim indI As Integer = 0
+            Dim itemIds(9) As Integer ' to select ten item to plot to a page
+            Dim nItemToPlot As Integer = 0
             For mj = 0 To items.Count - 1
                 If items(mj).onFlag = 1 Then
-                    arra1(indI) = items(mj).itemID
-                    indI = indI + 1
+                    itemIds(nItemToPlot) = items(mj).itemID
+                    nItemToPlot = nItemToPlot + 1
                 End If
-                If indI = 10 Or (mj = items.Count - 1 And indI > 0) Then
+                If nItemToPlot = 10 Or (mj = items.Count - 1 And nItemToPlot > 0) Then
                     ' page nItemToPlot is full with 10 items or end of active items
                     pic = New PictureBox : plotWidth = Int(600 * magnifier) : plotHeight = 750 : pic.Width = plotWidth : pic.Height = plotHeight
                     ' This uses the same ten-per-page paging as the quintile plots. The IRT page
@@ -680,12 +680,12 @@ Partial Public Class analysisForm
                     myGraphics = Graphics.FromImage(myBitmap2)
                     pic.Image = myBitmap2
                     myGraphics.SmoothingMode = (Drawing2D.SmoothingMode.HighQuality)
-                    Call graphModule.drawGraphIRT(myGraphics, arra1)
+                    Call graphModule.drawGraphIRT(myGraphics, itemIds)
                     Clipboard.Clear()
                     Clipboard.SetDataObject(pic.Image)
                     richTextBox1.SelectionStart = richTextBox1.Text.Length : richTextBox1.SelectionLength = 0 : richTextBox1.Paste()
                     outputStringGraph = "{\rtf " & outputStringGraph & "\page IRT Graph \par" & richTextBox1.Rtf & " \par } "
-                    richTextBox1.Text = "" : indI = 0 : ReDim arra1(9)
+                    richTextBox1.Text = "" : nItemToPlot = 0 : ReDim itemIds(9)
                 End If
             Next
         End If
