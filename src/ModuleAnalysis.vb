@@ -587,94 +587,94 @@ Module ModuleAnalysis
         On Error GoTo 888
 
         Dim biserialText As String
-        Dim temDoubleb() As Single, temDoublex() As Single
+        Dim bottomMeans() As Single, bottomScores() As Single
         Dim rn As Double
         Dim rPair, b As Single
-        Dim deScript As String
+        Dim corrLabel As String
         Dim k, df, topN, botN As Integer
-        Dim kr20Item As String = ""
-        Dim temStringx As String
+        Dim idbText As String = ""
+        Dim itemIdString As String
         Dim a As Single
-        Dim temDoublec() As Single
-        Dim R1, totalAnswer, nBottom, db, nTop As Integer
+        Dim middleMeans() As Single
+        Dim R1, totalAnswer, nBottom, tierSize, nTop As Integer
         Dim prop1, prop2 As Double
-        Dim temZ As String = ""
+        Dim rtfText As String = ""
         Dim result As Single
-        Dim tocString, seString, groupString, cellString, meanString, temString As String
+        Dim naString, nString, groupString, cellString, meanString, temString As String
         Dim tempScores() As Single
         Dim lineText As String
-        Dim temDoublet() As Single
-        Dim temDoubleText() As Single
-        Dim temDoubleq() As Single
+        Dim topMeans() As Single
+        Dim topScores() As Single
+        Dim difLevels() As Single
         Dim tempD() As Single
         Dim groupNo, gp As Integer
 
-        ReDim temDoublet(inputFormat.nItems - 1)
-        ReDim temDoublec(inputFormat.nItems - 1)
-        ReDim temDoubleb(inputFormat.nItems - 1)
-        ReDim temDoubleq(inputFormat.nItems - 1)
+        ReDim topMeans(inputFormat.nItems - 1)
+        ReDim middleMeans(inputFormat.nItems - 1)
+        ReDim bottomMeans(inputFormat.nItems - 1)
+        ReDim difLevels(inputFormat.nItems - 1)
         output.dpString = ""
         output.seString = ""
 
         R1 = 0
         totalAnswer = 0
         If output.tEnd = 0 Then
-            ReDim temDoubleText(0)
+            ReDim topScores(0)
         Else
-            ReDim temDoubleText(output.tEnd - output.tStart)
+            ReDim topScores(output.tEnd - output.tStart)
         End If
 
         'top group
         For k = output.tStart To output.tEnd
-            temDoublet(itemId) = temDoublet(itemId) + studs(k).itemPercentScores(itemId)
-            temDoubleText(R1) = studs(k).percentageScores(itemId)
+            topMeans(itemId) = topMeans(itemId) + studs(k).itemPercentScores(itemId)
+            topScores(R1) = studs(k).percentageScores(itemId)
             R1 = R1 + 1
         Next k
         If output.tStart > output.tEnd Then
-            temDoublet(itemId) = 0
+            topMeans(itemId) = 0
         Else
             ' Mean item percent score of the top tier; an empty tier gives 0.
-            temDoublet(itemId) = System.Math.Round(temDoublet(itemId) / (output.tEnd - output.tStart + 1), 2)
+            topMeans(itemId) = System.Math.Round(topMeans(itemId) / (output.tEnd - output.tStart + 1), 2)
         End If
 
         'middle group
         For k = output.mstart To output.mEnd
-            temDoublec(itemId) = temDoublec(itemId) + studs(k).itemPercentScores(itemId)
+            middleMeans(itemId) = middleMeans(itemId) + studs(k).itemPercentScores(itemId)
         Next k
         If output.mstart > output.mEnd Then
-            temDoublec(itemId) = 0
+            middleMeans(itemId) = 0
         Else
-            temDoublec(itemId) = System.Math.Round(temDoublec(itemId) / (output.mEnd - output.mstart + 1), 2)
+            middleMeans(itemId) = System.Math.Round(middleMeans(itemId) / (output.mEnd - output.mstart + 1), 2)
         End If
 
         'bottom group
         If output.bStart = 0 Then
-            ReDim temDoublex(0)
+            ReDim bottomScores(0)
         Else
-            ReDim temDoublex(output.bEnd - output.bStart)
+            ReDim bottomScores(output.bEnd - output.bStart)
         End If
         totalAnswer = 0
         For k = output.bStart To output.bEnd
-            temDoubleb(itemId) = temDoubleb(itemId) + studs(k).itemPercentScores(itemId)
-            temDoublex(totalAnswer) = studs(k).percentageScores(itemId)
+            bottomMeans(itemId) = bottomMeans(itemId) + studs(k).itemPercentScores(itemId)
+            bottomScores(totalAnswer) = studs(k).percentageScores(itemId)
             totalAnswer = totalAnswer + 1
         Next k
         If output.bStart > output.bEnd Then
-            temDoubleb(itemId) = 0
+            bottomMeans(itemId) = 0
         Else
-            temDoubleb(itemId) = System.Math.Round(temDoubleb(itemId) / (output.bEnd - output.bStart + 1), 2)
+            bottomMeans(itemId) = System.Math.Round(bottomMeans(itemId) / (output.bEnd - output.bStart + 1), 2)
         End If
         'difLevel
         ReDim tempD(inputFormat.numStudents - 1)
 
         For k = 0 To inputFormat.numStudents - 1
-            temDoubleq(itemId) = temDoubleq(itemId) + studs(k).itemPercentScores(itemId)
+            difLevels(itemId) = difLevels(itemId) + studs(k).itemPercentScores(itemId)
             tempD(k) = studs(k).itemPercentScores(itemId)
         Next k
 
         ' The difficulty of a continuous item is the mean item percent over all examinees, so
         ' inputFormat.numStudents must be above zero.
-        temDoubleq(itemId) = System.Math.Round(temDoubleq(itemId) / inputFormat.numStudents, 2)
+        difLevels(itemId) = System.Math.Round(difLevels(itemId) / inputFormat.numStudents, 2)
 
         items(itemId).sd = MathModule3.getSSVSD(tempD, 2)
 
@@ -711,7 +711,7 @@ Module ModuleAnalysis
         ' Reloads so the local copy includes what was stored into items(itemId) above.
         item = items(itemId)
 
-        item.difLev = System.Math.Round(temDoubleq(itemId), 0)
+        item.difLev = System.Math.Round(difLevels(itemId), 0)
 
         rPair = mathModule4.getRPair(itemScores, totalScores)
         item.correlation = mathModule4.roundup(rPair)
@@ -754,10 +754,10 @@ Module ModuleAnalysis
         b = mathModule4.roundup(b)
         item.correlationc = b
 
-        deScript = " Correlation"
+        corrLabel = " Correlation"
         biserialText = ""
         If item.itemType = 0 Then 'discrete
-            deScript = "Pt.Biserial"
+            corrLabel = "Pt.Biserial"
             ' Discrete items use sqrt(p(1 − p)) from the difficulty instead of the spread.
             item.iri = mathModule4.roundup(rPair * (System.Math.Sqrt(item.difLev / 100 * (1 - (item.difLev / 100)))))
             item.ptBiserial = rPair
@@ -785,30 +785,30 @@ Module ModuleAnalysis
         End If
 
 
-        temStringx = ""
+        itemIdString = ""
         If inputFormat.iDsOn = True Then
-            temStringx = " ID:" & items(itemId).itemID
+            itemIdString = " ID:" & items(itemId).itemID
         End If
-        kr20Item = kr20Item & itemId + 1 & " NumQuntiles:" & runFormat.quintiles & " Difficulty:" & System.Math.Round(temDoubleq(itemId), 0) & " " & deScript & ":" & rPair & _
-         temStringx & vbNewLine
+        idbText = idbText & itemId + 1 & " NumQuntiles:" & runFormat.quintiles & " Difficulty:" & System.Math.Round(difLevels(itemId), 0) & " " & corrLabel & ":" & rPair & _
+         itemIdString & vbNewLine
 
         lineText = ""
         For groupNo = 1 To runFormat.quintiles
             lineText = lineText & groupNo & "    "
         Next groupNo
-        kr20Item = kr20Item & StrDup(15, " ") & "    N   NA    " & lineText & "Score%" & vbNewLine
+        idbText = idbText & StrDup(15, " ") & "    N   NA    " & lineText & "Score%" & vbNewLine
 
         'for rtf file 'N  --NA   %
-        temZ = temZ & "{\cf3\fs24\b " & "Item: " & itemId + 1 & temStringx & "}" & " \par " & "\b Difficulty:" & "\b0 " & item.difLev & _
-                " \b " & deScript & ":" & "\b0 " & rPair & " (95% CI: " & lowerCon & " to " & upperCon & ") \b Corrected-" & deScript & ":" & "\b0 " & b & " \par " & biserialText & _
+        rtfText = rtfText & "{\cf3\fs24\b " & "Item: " & itemId + 1 & itemIdString & "}" & " \par " & "\b Difficulty:" & "\b0 " & item.difLev & _
+                " \b " & corrLabel & ":" & "\b0 " & rPair & " (95% CI: " & lowerCon & " to " & upperCon & ") \b Corrected-" & corrLabel & ":" & "\b0 " & b & " \par " & biserialText & _
                 "    \b "
-        temZ = temZ & "Item-Reliability:" & "\b0 " & item.iri & " \par "
+        rtfText = rtfText & "Item-Reliability:" & "\b0 " & item.iri & " \par "
 
         If inputFormat.criterionScore Then
-            temZ = temZ & "    \b " & deScript & " (Criterion Score):" & "\b0 " & critR & " \par "
+            rtfText = rtfText & "    \b " & corrLabel & " (Criterion Score):" & "\b0 " & critR & " \par "
         End If
 
-        temZ = temZ & StrDup(15, " ") & "    N   NA  "
+        rtfText = rtfText & StrDup(15, " ") & "    N   NA  "
         groupString = ""
         For k = 0 To runFormat.numUnequalGroup - 1
             lineText = k + 1
@@ -820,16 +820,16 @@ Module ModuleAnalysis
             groupString = groupString & lineText
         Next k
 
-        temZ = temZ & "\ul " & groupString & "\ul0 "
-        temZ = temZ & "  Scores(%) \par " & StrDup(27, " ") & "{\fs16 " & "% of N " & "}" & " \par "
+        rtfText = rtfText & "\ul " & groupString & "\ul0 "
+        rtfText = rtfText & "  Scores(%) \par " & StrDup(27, " ") & "{\fs16 " & "% of N " & "}" & " \par "
         lineText = "All Examinees:"
         lineText = lineText & StrDup(15 - Len(lineText), " ")
-        seString = inputFormat.numStudents
-        seString = convertString(5, seString)
-        tocString = items(itemId).numNA
-        tocString = convertString(5, tocString)
+        nString = inputFormat.numStudents
+        nString = convertString(5, nString)
+        naString = items(itemId).numNA
+        naString = convertString(5, naString)
 
-        lineText = lineText & seString & tocString
+        lineText = lineText & nString & naString
 
         groupString = ""
         For k = 0 To runFormat.quintiles - 1
@@ -838,10 +838,10 @@ Module ModuleAnalysis
             groupString = groupString & temString
         Next
 
-        meanString = System.Math.Round(temDoubleq(itemId), 0)
+        meanString = System.Math.Round(difLevels(itemId), 0)
         meanString = convertString(6, meanString)
 
-        kr20Item = kr20Item & lineText & groupString & meanString & vbNewLine
+        idbText = idbText & lineText & groupString & meanString & vbNewLine
 
         'used to output unequal along continuous
         groupString = ""
@@ -852,25 +852,25 @@ Module ModuleAnalysis
             temString = convertString(5, temString)
             groupString = groupString & temString
         Next
-        temZ = temZ & lineText & groupString & meanString & " \par "
+        rtfText = rtfText & lineText & groupString & meanString & " \par "
 
         '1.displaying top group info
         If output.tEnd = 0 And output.tStart > 0 Then
-            db = 0
+            tierSize = 0
         Else
-            db = output.tEnd - output.tStart + 1
+            tierSize = output.tEnd - output.tStart + 1
         End If
-        If db <= 0 Then
-            db = 0
+        If tierSize <= 0 Then
+            tierSize = 0
         End If
 
-        tocString = output.topTierNA(itemId)
-        tocString = convertString(5, tocString)
-        seString = db
-        seString = convertString(5, seString)
+        naString = output.topTierNA(itemId)
+        naString = convertString(5, naString)
+        nString = tierSize
+        nString = convertString(5, nString)
         lineText = "Top " & runFormat.tierPercent & "%:"
         lineText = lineText & StrDup(15 - Len(lineText), " ")
-        lineText = lineText & seString & tocString
+        lineText = lineText & nString & naString
 
 
         groupString = ""
@@ -879,9 +879,9 @@ Module ModuleAnalysis
             temString = convertString(5, temString)
             groupString = groupString & temString
         Next
-        meanString = System.Math.Round(temDoublet(itemId), 0)
+        meanString = System.Math.Round(topMeans(itemId), 0)
         meanString = convertString(6, meanString)
-        kr20Item = kr20Item & lineText & groupString & meanString & vbNewLine
+        idbText = idbText & lineText & groupString & meanString & vbNewLine
 
         groupString = ""
         For k = 0 To runFormat.numUnequalGroup - 1
@@ -892,34 +892,34 @@ Module ModuleAnalysis
             groupString = groupString & temString
         Next
 
-        temZ = temZ & lineText & groupString & meanString & " \par "
+        rtfText = rtfText & lineText & groupString & meanString & " \par "
 
         '2.displaying middle group info
         If output.mEnd = 0 Then
-            db = 0
+            tierSize = 0
         Else
-            db = output.mEnd - output.mstart + 1
+            tierSize = output.mEnd - output.mstart + 1
         End If
-        If db <= 0 Then
-            db = 0
+        If tierSize <= 0 Then
+            tierSize = 0
         End If
 
-        tocString = output.middleTierNA(itemId)
-        tocString = convertString(5, tocString)
-        seString = db
-        seString = convertString(5, seString)
+        naString = output.middleTierNA(itemId)
+        naString = convertString(5, naString)
+        nString = tierSize
+        nString = convertString(5, nString)
         lineText = "Middle " & 100 - 2 * runFormat.tierPercent & "%:"
         lineText = lineText & StrDup(15 - Len(lineText), " ")
-        lineText = lineText & seString & tocString
+        lineText = lineText & nString & naString
         groupString = ""
         For k = 0 To runFormat.quintiles - 1
             temString = System.Math.Round(output.middleQuintiles(itemId, k), 0)
             temString = convertString(5, temString)
             groupString = groupString & temString
         Next
-        meanString = System.Math.Round(temDoublec(itemId), 0)
+        meanString = System.Math.Round(middleMeans(itemId), 0)
         meanString = convertString(6, meanString)
-        kr20Item = kr20Item & lineText & groupString & meanString & vbNewLine
+        idbText = idbText & lineText & groupString & meanString & vbNewLine
 
         groupString = ""
         For k = 0 To runFormat.numUnequalGroup - 1
@@ -930,38 +930,38 @@ Module ModuleAnalysis
             groupString = groupString & temString
         Next
 
-        temZ = temZ & lineText & groupString & meanString & " \par "
+        rtfText = rtfText & lineText & groupString & meanString & " \par "
 
         '3.displaying bottom group info
         If output.bEnd = 0 Then
-            db = 0
+            tierSize = 0
         Else
-            db = output.bEnd - output.bStart + 1
+            tierSize = output.bEnd - output.bStart + 1
         End If
 
-        If db <= 0 Then
-            db = 0
+        If tierSize <= 0 Then
+            tierSize = 0
         End If
-        seString = db
-        seString = convertString(5, seString)
-        tocString = output.bottomTierNA(itemId)
-        tocString = convertString(5, tocString)
+        nString = tierSize
+        nString = convertString(5, nString)
+        naString = output.bottomTierNA(itemId)
+        naString = convertString(5, naString)
 
 
         lineText = "Bottom " & runFormat.tierPercent & "%:"
         lineText = lineText & StrDup(15 - Len(lineText), " ")
-        lineText = lineText & seString & tocString
+        lineText = lineText & nString & naString
         groupString = ""
-        tocString = output.bottomTierNA(itemId)
+        naString = output.bottomTierNA(itemId)
         For k = 0 To runFormat.quintiles - 1
             temString = System.Math.Round(output.bottomQuintiles(itemId, k), 0)
             temString = convertString(5, temString)
             groupString = groupString & temString
         Next
-        meanString = System.Math.Round(temDoubleb(itemId), 0)
+        meanString = System.Math.Round(bottomMeans(itemId), 0)
         meanString = convertString(6, meanString)
 
-        kr20Item = kr20Item & lineText & groupString & meanString & vbNewLine
+        idbText = idbText & lineText & groupString & meanString & vbNewLine
 
         groupString = ""
         For k = 0 To runFormat.numUnequalGroup - 1
@@ -977,7 +977,7 @@ Module ModuleAnalysis
         Next
 
         ' The first two characters stay outside the underline.
-        temZ = temZ & lineText & Mid(groupString, 1, 2) & "\ul " & _
+        rtfText = rtfText & lineText & Mid(groupString, 1, 2) & "\ul " & _
             Mid(groupString, 3) & "\ul0 " & meanString & " \par "
 
         lineText = "Scores (%):"
@@ -990,7 +990,7 @@ Module ModuleAnalysis
         Next
         meanString = outputFormat.classAverage
         meanString = convertString(6, meanString)
-        kr20Item = kr20Item & lineText & groupString & meanString & vbNewLine
+        idbText = idbText & lineText & groupString & meanString & vbNewLine
 
         groupString = ""
         For k = 0 To runFormat.numUnequalGroup - 1
@@ -998,16 +998,16 @@ Module ModuleAnalysis
             temString = convertString(5, temString)
             groupString = groupString & temString
         Next
-        temZ = temZ & lineText & groupString & meanString & " \par "
+        rtfText = rtfText & lineText & groupString & meanString & " \par "
 
         ' Discrimination index = top mean minus bottom mean item percent; for example, 78.4 − 41.6
         ' gives 37.
-        df = System.Math.Round(temDoublet(itemId) - temDoubleb(itemId), 0)
+        df = System.Math.Round(topMeans(itemId) - bottomMeans(itemId), 0)
 
 
-        kr20Item = kr20Item & "Discrimination: " & df & vbNewLine
+        idbText = idbText & "Discrimination: " & df & vbNewLine
 
-        kr20Item = kr20Item & "Next-----" & vbNewLine & vbNewLine
+        idbText = idbText & "Next-----" & vbNewLine & vbNewLine
 
         item.disInd = df
 
@@ -1034,19 +1034,19 @@ Module ModuleAnalysis
         lineText = result
 
         output.seString = output.seString & convertString(6, lineText)
-        cellString = System.Math.Round(temDoublet(itemId) - temDoubleb(itemId), 0)
+        cellString = System.Math.Round(topMeans(itemId) - bottomMeans(itemId), 0)
         lineText = "Discrimination:"
         lineText = lineText & StrDup(25 - Len(lineText), " ")
         output.dpString = lineText & output.dpString & convertString(6, cellString) & " \par "
         lineText = "S.E. of Discrimination:"
         lineText = lineText & StrDup(25 - Len(lineText), " ")
         output.seString = lineText & output.seString & " \par \par "
-        temZ = temZ & output.dpString
-        temZ = temZ & output.seString
+        rtfText = rtfText & output.dpString
+        rtfText = rtfText & output.seString
 
 
-        item.idbString = kr20Item
-        item.rtfString = temZ
+        item.idbString = idbText
+        item.rtfString = rtfText
         items(itemId) = item
         Exit Sub
 888:
