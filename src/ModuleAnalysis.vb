@@ -183,7 +183,7 @@ Module ModuleAnalysis
         Dim dMod, answerCount As Integer
         Dim temY, temZ As String
         Dim prop1, prop2, rn As Double
-        Dim quotation As String
+        Dim rowText As String
         Dim bis, bise As Single
 
         item = items(itemId)
@@ -217,7 +217,7 @@ Module ModuleAnalysis
 
         For k = dMod To items(itemId).maxChoice
             ' An option is shown when it is among A–E, was chosen by someone, or is the key. Every
-            ' option loop here and in getStringx uses this same test so the columns line up.
+            ' option loop here and in getTierRow uses this same test so the columns line up.
             If k < 6 Or output.totalAnswerStat(itemId, k) > 0 Or k = _
                 items(itemId).answerIndex Then
                 ' Percent of all examinees picking this option. For the key this is the
@@ -320,28 +320,28 @@ Module ModuleAnalysis
 
         rtfAnswer = rtfAnswer & StrDup(15, " ") & "    N   NA"
         dpOutString = dpOutString & StrDup(15, " ") & "    N   NA"
-        quotation = ""
+        rowText = ""
         For k = 1 To items(itemId).maxChoice
             If k < 6 Or output.totalAnswerStat(itemId, k) > 0 Or k = _
                 items(itemId).answerIndex Then
                 temY = Chr(64 + k)
                 If k = items(itemId).answerIndex Then
                     temY = "*" & temY
-                    quotation = quotation & "   " & temY
+                    rowText = rowText & "   " & temY
                 Else
-                    quotation = quotation & "    " & temY
+                    rowText = rowText & "    " & temY
                 End If
             End If
         Next k
         ' The first two characters stay outside the underline.
-        rtfAnswer = rtfAnswer & Mid(quotation, 1, 2) & "\ul " & Mid(quotation, 3) & _
+        rtfAnswer = rtfAnswer & Mid(rowText, 1, 2) & "\ul " & Mid(rowText, 3) & _
                     "\ul0 \par "
         rtfAnswer = rtfAnswer & StrDup(28, " ") & "{\fs16 " & "% of N " & "} \par "
-        dpOutString = dpOutString & quotation & vbNewLine
+        dpOutString = dpOutString & rowText & vbNewLine
 
         dpOutString = dpOutString & "All Examinees: " & temString & vbNewLine
         rtfAnswer = rtfAnswer & "All Examinees: " & temString & " \par "
-        ' f1s is filled by the group-1 getStringx call and read by the standard-error loop below,
+        ' f1s is filled by the group-1 getTierRow call and read by the standard-error loop below,
         ' so this reset must come before that call.
         output.f1s = New Integer(26) {}
         Dim nn1, nn2 As Integer
@@ -349,40 +349,40 @@ Module ModuleAnalysis
         ' Group 1 also records the top tier's counts and percentages (f1s, topTemIntegers,
         ' topInteger), and group 3 records bottomInteger. The order top, middle, bottom matters
         ' for what the loops below read.
-        quotation = getStringx(itemId, output.tStart, output.tEnd, 1)
+        rowText = getTierRow(itemId, output.tStart, output.tEnd, 1)
 
         temY = "Top " & runFormat.tierPercent & "%:"
         temY = temY & StrDup(15 - Len(temY), " ")
 
-        dpOutString = dpOutString & (temY) & quotation & vbNewLine
+        dpOutString = dpOutString & (temY) & rowText & vbNewLine
 
-        quotation = getStringx(itemId, output.tStart, output.tEnd, 1, 1)
+        rowText = getTierRow(itemId, output.tStart, output.tEnd, 1, 1)
 
-        rtfAnswer = rtfAnswer & (temY) & quotation & " \par "
+        rtfAnswer = rtfAnswer & (temY) & rowText & " \par "
 
         'middle tier calculation
-        quotation = getStringx(itemId, output.mstart, output.mEnd, 2)
+        rowText = getTierRow(itemId, output.mstart, output.mEnd, 2)
 
         temY = "Middle " & 100 - 2 * runFormat.tierPercent & "%:"
         temY = temY & StrDup(15 - Len(temY), " ")
-        dpOutString = dpOutString & (temY) & quotation & vbNewLine
-        quotation = getStringx(itemId, output.mstart, output.mEnd, 2, 1)
+        dpOutString = dpOutString & (temY) & rowText & vbNewLine
+        rowText = getTierRow(itemId, output.mstart, output.mEnd, 2, 1)
 
-        rtfAnswer = rtfAnswer & (temY) & quotation & " \par "
+        rtfAnswer = rtfAnswer & (temY) & rowText & " \par "
         'bottom tier calculation
 
         temY = "Bottom " & runFormat.tierPercent & "%:"
         temY = temY & StrDup(15 - Len(temY), " ")
-        quotation = getStringx(itemId, output.bStart, output.bEnd, 3)
+        rowText = getTierRow(itemId, output.bStart, output.bEnd, 3)
         nn2 = output.bEnd - output.bStart + 1
 
-        dpOutString = dpOutString & (temY) & quotation & vbNewLine
+        dpOutString = dpOutString & (temY) & rowText & vbNewLine
 
-        quotation = getStringx(itemId, output.bStart, output.bEnd, 3, 1)
+        rowText = getTierRow(itemId, output.bStart, output.bEnd, 3, 1)
 
-        rtfAnswer = rtfAnswer & (temY) & quotation & " \par "
+        rtfAnswer = rtfAnswer & (temY) & rowText & " \par "
 
-        quotation = ""
+        rowText = ""
         Dim pro As Single
         For k = 1 To items(itemId).maxChoice
             If k < 6 Or output.totalAnswerStat(itemId, k) > 0 Or k = _
@@ -405,15 +405,15 @@ Module ModuleAnalysis
                     temZ = StrDup(5 - Len(temZ), " ") & temZ
                 End If
 
-                quotation = quotation & temZ
+                rowText = rowText & temZ
             End If
         Next k
 
         temY = "Scores(%):"
         temY = temY & StrDup(25 - Len(temY), " ")
 
-        dpOutString = dpOutString & temY & quotation & vbNewLine
-        rtfAnswer = rtfAnswer & temY & quotation & " \par "
+        dpOutString = dpOutString & temY & rowText & vbNewLine
+        rtfAnswer = rtfAnswer & temY & rowText & " \par "
 
 
         output.dpString = ""
@@ -424,8 +424,8 @@ Module ModuleAnalysis
         For k = 1 To items(itemId).maxChoice
             If k < 6 Or output.totalAnswerStat(itemId, k) > 0 Or k = _
                 items(itemId).answerIndex Then
-                ' tierAnswerStat holds the bottom tier here because the last getStringx call
-                ' before this loop was for group 3. Moving a getStringx call after that one would
+                ' tierAnswerStat holds the bottom tier here because the last getTierRow call
+                ' before this loop was for group 3. Moving a getTierRow call after that one would
                 ' change n2.
                 n2 = output.tierAnswerStat(itemId, k)
 
@@ -482,7 +482,7 @@ Module ModuleAnalysis
     ''' option. Group 1 is the top tier and group 3 the bottom; rtfOn = 1 adds the rtf underline on
     ''' the bottom row.
     ''' </summary>
-    Private Function getStringx(ByVal itemId As Integer, ByVal startIndex As Integer, ByVal endIndex As Integer, _
+    Private Function getTierRow(ByVal itemId As Integer, ByVal startIndex As Integer, ByVal endIndex As Integer, _
     ByVal group As Integer, Optional ByVal rtfOn As Integer = 0) As String
         Dim k, l As Integer
         Dim temZ, temString As String
