@@ -14,18 +14,17 @@ Public Class irtForm
 
     Private Sub estimateButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles estimateButton.Click
         Dim Theta_predicted As Single = 1
-        Dim Point_biserial_corrected As Boolean = False
-        Dim Estimate_Ability As String
-        Dim Bound_Ability As Integer = 0
-        Dim Estimate_limit As Integer = 0
+        Dim Calibrated As Boolean = False
+        Dim Report As String
+        Dim Student_j As Integer = 0
+        Dim Rounds_done As Integer = 0
         Dim Max_Iterations As Integer = 10
         Dim DeltaA As Single
         Dim DeltaA_Sum As Single
         Dim DeltaB_Sum As Single
-        Dim L As Single
         Dim k As Integer
-        Dim MaxDeltaIndex As Integer
-        Dim Errorless As Boolean
+        Dim MinDeviationIndex As Integer
+        Dim Item_moved As Boolean
         Dim DeltaForItemParams(2) As Single
         Dim SumDeviation(2) As Single
         Dim ItemParamValues(2) As Single
@@ -58,10 +57,10 @@ Public Class irtForm
         studs(1).scores(2) = 0
         studs(1).observedAbility = 1 / 3
         'start calibrating
-        Do While Estimate_limit <= Max_Iterations And Point_biserial_corrected = False
-            Errorless = False
+        Do While Rounds_done <= Max_Iterations And Calibrated = False
+            Item_moved = False
             'calculate theta_predicted for all students
-            For Bound_Ability = 0 To 1
+            For Student_j = 0 To 1
                 ' Every student restarts from theta 1, so no estimate carries over from the
                 ' previous student or round.
                 Theta_predicted = 1 'start with 1, good guess
@@ -70,12 +69,12 @@ Public Class irtForm
                     DeltaB_Sum = 0
                     DeltaA_Sum = 0
                     For Item_number_j = 0 To 2 'consider items j to N
-                        studs(Bound_Ability).ps(Item_number_j) = getPsuccess(ItemParamValues(Item_number_j), ItemDiscrimValues(Item_number_j), Theta_predicted)
-                        studs(Bound_Ability).qs(Item_number_j) = 1 - studs(Bound_Ability).ps(Item_number_j)
-                        studs(Bound_Ability).aups(Item_number_j) = ItemDiscrimValues(Item_number_j) * (studs(Bound_Ability).scores(Item_number_j) - studs(Bound_Ability).ps(Item_number_j))
-                        DeltaA_Sum += studs(Bound_Ability).aups(Item_number_j)
-                        studs(Bound_Ability).aapqs(Item_number_j) = ItemDiscrimValues(Item_number_j) * ItemDiscrimValues(Item_number_j) * studs(Bound_Ability).ps(Item_number_j) * studs(Bound_Ability).qs(Item_number_j)
-                        DeltaB_Sum += studs(Bound_Ability).aapqs(Item_number_j)
+                        studs(Student_j).ps(Item_number_j) = getPsuccess(ItemParamValues(Item_number_j), ItemDiscrimValues(Item_number_j), Theta_predicted)
+                        studs(Student_j).qs(Item_number_j) = 1 - studs(Student_j).ps(Item_number_j)
+                        studs(Student_j).aups(Item_number_j) = ItemDiscrimValues(Item_number_j) * (studs(Student_j).scores(Item_number_j) - studs(Student_j).ps(Item_number_j))
+                        DeltaA_Sum += studs(Student_j).aups(Item_number_j)
+                        studs(Student_j).aapqs(Item_number_j) = ItemDiscrimValues(Item_number_j) * ItemDiscrimValues(Item_number_j) * studs(Student_j).ps(Item_number_j) * studs(Student_j).qs(Item_number_j)
+                        DeltaB_Sum += studs(Student_j).aapqs(Item_number_j)
                     Next
                     ' Newton-Raphson step for ability: the sum of a(u - p) divided by the sum of
                     ' a²pq. For student 1 at theta 1, p is 0.731, 0.5 and 0.622, so the step is
@@ -84,11 +83,10 @@ Public Class irtForm
                     ' This test is the only way out of the inner loop. The estimate is stored only
                     ' once the step falls below 0.05.
                     If Math.Abs(DeltaA) < 0.05 Then
-                        studs(Bound_Ability).predictedAbility = Theta_predicted
+                        studs(Student_j).predictedAbility = Theta_predicted
                         NR_max_reached = True
                     Else
-                        L = Theta_predicted + DeltaA
-                        Theta_predicted = L
+                        Theta_predicted += DeltaA
                     End If
                 Loop
             Next
@@ -98,68 +96,67 @@ Public Class irtForm
             DeltaForItemParams(0) = 0
             DeltaForItemParams(1) = 0.2
             DeltaForItemParams(2) = -0.2
-            Errorless = False 'amending myvariable to False as default
+            Item_moved = False 'amending myvariable to False as default
             For Item_j = 0 To 2
                 For NR_k = 0 To 2
                     SumDeviation(NR_k) = 0
-                    For Bound_Ability = 0 To 1
-                        SumDeviation(NR_k) += Math.Abs(studs(Bound_Ability).scores(Item_j) - getPsuccess(ItemParamValues(Item_j) + DeltaForItemParams(NR_k), ItemDiscrimValues(Item_j), studs(Bound_Ability).predictedAbility))
+                    For Student_j = 0 To 1
+                        SumDeviation(NR_k) += Math.Abs(studs(Student_j).scores(Item_j) - getPsuccess(ItemParamValues(Item_j) + DeltaForItemParams(NR_k), ItemDiscrimValues(Item_j), studs(Student_j).predictedAbility))
                     Next
                 Next
                 ' Pick the shift with the smallest total deviation. Because the comparison is
                 ' strict, a tie keeps the lower index, so "no shift" wins any tie.
-                MaxDeltaIndex = 0
+                MinDeviationIndex = 0
                 For NR_k = 1 To 2
-                    If SumDeviation(MaxDeltaIndex) > SumDeviation(NR_k) Then MaxDeltaIndex = NR_k
+                    If SumDeviation(MinDeviationIndex) > SumDeviation(NR_k) Then MinDeviationIndex = NR_k
                 Next
-                ' Errorless turns True as soon as any item's difficulty moves, and that keeps the
+                ' Item_moved turns True as soon as any item's difficulty moves, and that keeps the
                 ' calibration running.
-                If MaxDeltaIndex > 0 Then Errorless = True
-                ItemParamValues(Item_j) += DeltaForItemParams(MaxDeltaIndex)
+                If MinDeviationIndex > 0 Then Item_moved = True
+                ItemParamValues(Item_j) += DeltaForItemParams(MinDeviationIndex)
             Next
             ' A round in which no item moved ends the calibration.
-            If Errorless = False Then Point_biserial_corrected = True
-            Estimate_limit += 1
+            If Item_moved = False Then Calibrated = True
+            Rounds_done += 1
         Loop 'calibration cycle
-        Estimate_Ability = ""
-        Bound_Ability = 0
+        Report = ""
+        Student_j = 0
         Do
             ' Students are listed starting from 1, not from the zero-based index.
-            Estimate_Ability = Estimate_Ability & (Bound_Ability + 1) & ": " & studs(Bound_Ability).predictedAbility & vbCr & vbLf
-            Bound_Ability += 1
-        Loop Until Bound_Ability > 1
+            Report = Report & (Student_j + 1) & ": " & studs(Student_j).predictedAbility & vbCr & vbLf
+            Student_j += 1
+        Loop Until Student_j > 1
         k = 0
         Do
-            Estimate_Ability = Estimate_Ability & "Item: " & (k + 1) & ": " & ItemParamValues(k) & " " & ItemDiscrimValues(k) & vbCrLf
+            Report = Report & "Item: " & (k + 1) & ": " & ItemParamValues(k) & " " & ItemDiscrimValues(k) & vbCrLf
             k += 1
         Loop Until k > 2
-        MsgBox(Estimate_Ability)
+        MsgBox(Report)
     End Sub
 
     ''' <summary>
     ''' Two-parameter logistic: P = 1 / (1 + e^(-a(theta - b))). With a = 1, b = 0 and theta = 1, P
     ''' is about 0.731.
     ''' </summary>
-    Private Function getPsuccess(b As Single, a As Single, deta As Single)
+    Private Function getPsuccess(b As Single, a As Single, theta As Single)
         ' Euler's number held as a Single, so results carry single precision.
         Dim e As Single = 2.7182817
-        Dim result As Single = (1.0 + e ^ (-1 * a * (deta - b))) ^ -1
+        Dim result As Single = (1.0 + e ^ (-1 * a * (theta - b))) ^ -1
         Return result
     End Function
 
     Private Sub realButton_Click(sender As System.Object, e As System.EventArgs) Handles realButton.Click
         Dim Theta_predicted As Single = 1
-        Dim Point_biserial_corrected As Boolean = False
-        Dim Estimate_Ability As String
-        Dim Bound_Ability As Integer = 0
-        Dim Estimate_limit As Integer = 0
+        Dim Calibrated As Boolean = False
+        Dim Report As String
+        Dim Student_j As Integer = 0
+        Dim Rounds_done As Integer = 0
         Dim Max_Iterations As Integer = 10
         Dim DeltaA As Single
         Dim DeltaA_Sum As Single
         Dim DeltaB_Sum As Single
-        Dim L As Single
-        Dim MaxDeltaIndex As Integer
-        Dim Errorless As Boolean
+        Dim MinDeviationIndex As Integer
+        Dim Item_moved As Boolean
         Dim DeltaForItemParams(2) As Single
         Dim SumDeviation(2) As Single
         ' Leave before calibrating when either collection was never loaded.
@@ -173,14 +170,12 @@ Public Class irtForm
         Dim abilities(studs.Count - 1) As Single
         Dim p As Single
         For i As Integer = 0 To items.Count - 1
-            item = items(i)
             ItemParamValues(i) = 0
             ItemDiscrimValues(i) = 1
-            items(i) = item
         Next
         ' Same limit as the sample: at most 11 rounds, or fewer once no item moves.
-        Do While Estimate_limit <= Max_Iterations And Point_biserial_corrected = False
-            Errorless = False
+        Do While Rounds_done <= Max_Iterations And Calibrated = False
+            Item_moved = False
             'calculate theta_predicted for all students
             For j As Integer = 0 To studs.Count - 1
                 Theta_predicted = 1
@@ -202,15 +197,14 @@ Public Class irtForm
                         abilities(j) = Theta_predicted
                         NR_max = True
                     Else
-                        L = Theta_predicted + DeltaA
-                        Theta_predicted = L
+                        Theta_predicted += DeltaA
                     End If
                 Loop
             Next
             DeltaForItemParams(0) = 0
             DeltaForItemParams(1) = 0.2
             DeltaForItemParams(2) = -0.2
-            Errorless = False 'amending myvariable to False as default
+            Item_moved = False 'amending myvariable to False as default
             For Item_j = 0 To items.Count - 1
                 For NR_k = 0 To 2
                     SumDeviation(NR_k) = 0
@@ -218,29 +212,27 @@ Public Class irtForm
                         SumDeviation(NR_k) += Math.Abs(studs(S_j).rawScoresUnweight(Item_j) - getPsuccess(ItemParamValues(Item_j) + DeltaForItemParams(NR_k), ItemDiscrimValues(Item_j), abilities(S_j)))
                     Next
                 Next
-                MaxDeltaIndex = 0
+                MinDeviationIndex = 0
                 For NR_k = 1 To 2
-                    If SumDeviation(MaxDeltaIndex) > SumDeviation(NR_k) Then MaxDeltaIndex = NR_k
+                    If SumDeviation(MinDeviationIndex) > SumDeviation(NR_k) Then MinDeviationIndex = NR_k
                 Next
-                If MaxDeltaIndex > 0 Then Errorless = True
-                item = items(Item_j)
-                ItemParamValues(Item_j) += DeltaForItemParams(MaxDeltaIndex)
-                items(Item_j) = item
+                If MinDeviationIndex > 0 Then Item_moved = True
+                ItemParamValues(Item_j) += DeltaForItemParams(MinDeviationIndex)
             Next
-            If Errorless = False Then Point_biserial_corrected = True
-            Estimate_limit += 1
+            If Item_moved = False Then Calibrated = True
+            Rounds_done += 1
         Loop 'calibration cycle
-        Estimate_Ability = ""
+        Report = ""
         For j As Integer = 0 To studs.Count - 1
             ' A blank pair of lines is added before every fifth entry.
-            If j Mod 5 = 0 Then Estimate_Ability &= vbCrLf & vbCrLf
-            Estimate_Ability &= (j + 1) & ": " & abilities(j) & "   "
+            If j Mod 5 = 0 Then Report &= vbCrLf & vbCrLf
+            Report &= (j + 1) & ": " & abilities(j) & "   "
         Next
         For i As Integer = 0 To items.Count - 1
-            If i Mod 5 = 0 Then Estimate_Ability &= vbCrLf & vbCrLf
-            Estimate_Ability &= "Item: " & (i + 1) & ": " & ItemParamValues(i) & " " & ItemDiscrimValues(i) & "   "
+            If i Mod 5 = 0 Then Report &= vbCrLf & vbCrLf
+            Report &= "Item: " & (i + 1) & ": " & ItemParamValues(i) & " " & ItemDiscrimValues(i) & "   "
         Next
-        MsgBox(Estimate_Ability)
+        MsgBox(Report)
     End Sub
 
     Private Sub exitButton_Click(sender As System.Object, e As System.EventArgs) Handles exitButton.Click
