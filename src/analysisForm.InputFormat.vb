@@ -194,7 +194,7 @@ Partial Public Class analysisForm
                 tempArray = Split(firstDataLine, "|")
             End If
             If inputFormat.delimiter = 3 Then
-                tempArray = Split(firstDataLine, Chr(9))
+                tempArray = Split(firstDataLine, vbTab)
             End If
             ' With a delimiter, the indentation covers the identifier plus its delimiter. So the
             ' first field must be one character shorter than the blank count: 6 leading blanks
@@ -253,7 +253,7 @@ Partial Public Class analysisForm
             ElseIf (inputFormat.delimiter = 2) Then
                 dataArray = Split(inputFormat.answerString, "|")
             ElseIf (inputFormat.delimiter = 3) Then
-                dataArray = Split(inputFormat.answerString, Chr(9)) 'tab
+                dataArray = Split(inputFormat.answerString, vbTab)
             End If
         End If
         If (inputFormat.weightsOn) Then

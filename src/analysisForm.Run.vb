@@ -46,8 +46,8 @@ Partial Public Class analysisForm
         fPath1 = outputPath.Text & "\" & OutfileName1.Text
         If IO.File.Exists(fPath1) Then
             temInteger = MsgBox("File: " & OutfileName1.Text & " already existed." & " Overwrite ? ", MsgBoxStyle.YesNo)
-            ' MsgBox returns 7 for No, which cancels the run.
-            If temInteger = 7 Then Exit Sub
+            ' Answering No cancels the run.
+            If temInteger = vbNo Then Exit Sub
         End If
 
         ' Check the file name before constructing the path from it - Jan 12, 2019
@@ -75,7 +75,7 @@ Partial Public Class analysisForm
         fPath2 = outputPath.Text & "\" & OutFileName2.Text
         If IO.File.Exists(fPath2) Then
             temInteger = MsgBox("File: " & OutFileName2.Text & " already existed." & " Overwrite ? ", MsgBoxStyle.YesNo)
-            If temInteger = 7 Then Exit Sub
+            If temInteger = vbNo Then Exit Sub
         End If
 
         ' check if students scores already read

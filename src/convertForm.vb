@@ -118,7 +118,7 @@ errorHandler:
 
         If File.Exists(outFileName) Then '<= outputfile already exists
             answer = MsgBox("File already existed. Overwrite ? ", MsgBoxStyle.YesNo)
-            If answer = 7 Then  '==>MsgBoxResult.No then
+            If answer = vbNo Then
                 Exit Sub
             End If
         End If

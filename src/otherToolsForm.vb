@@ -117,8 +117,8 @@ Public Class otherToolsForm
         pathString = pathText.Text + "\" + exportFN.Text
         If System.IO.File.Exists(pathString) Then
             temInteger = MsgBox("File already existed. Overwrite ? ", vbYesNo)
-            ' 7 is the vbNo result, so answering No leaves the existing file untouched.
-            If temInteger = 7 Then
+            ' Answering No leaves the existing file untouched.
+            If temInteger = vbNo Then
                 Exit Sub
             End If
         End If
