@@ -32,7 +32,7 @@ Module graphModule
         sf1.Alignment = StringAlignment.Center
         sf1.LineAlignment = StringAlignment.Center
         paintLine = New Pen(Color.Blue)
-        paintLine.Width = CSng(curveLW * 1)
+        paintLine.Width = curveLW
         ' Any runtime error below jumps to 888, shows the message and leaves whatever was already
         ' drawn on g.
         On Error GoTo 888
@@ -459,7 +459,7 @@ Module graphModule
         itemCt = CInt(100 / runFormat.quintiles)
         fontCourier10 = New System.Drawing.Font(myFontName, 8)
 		font15 = New System.Drawing.Font(myFontName, 12)
-		magX = CSng(1)
+		magX = 1
 		barX2 = Int(300 * magX)
 		barY2 = Int(100 * magX)
 		plotOffsetY = 20 * magX
@@ -598,7 +598,7 @@ Module graphModule
         On Error GoTo 888
 
         fontCourier8 = New Font("Courier New", 8)
-        magX = CSng(1)
+        magX = 1
         'this creates plotBox:
         barX2 = Int(240 * magX)
         barY2 = Int(100 * magX) '=100

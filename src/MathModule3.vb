@@ -885,17 +885,16 @@ Module MathModule3
         'based on the number of allowed test students, allowed middle students
         'and allowed bottom students, determine the deviation from ideal.
         'positive deviation is added; negative deviation removed
-        Dim defaultRetVal As Single
-        Dim testCount As Integer
+        Dim topCount As Integer
         Dim middleCount As Integer
         Dim bottomCount As Integer
 
         ' A negative end index means an empty top range. The middle range has no such check, so it
         ' needs mend >= mstart - 1.
         If tend >= 0 Then
-            testCount = tend - tstart + 1
+            topCount = tend - tstart + 1
         Else
-            testCount = 0
+            topCount = 0
         End If
         middleCount = mend - mstart + 1
         If eEnd >= 0 Then
@@ -904,9 +903,7 @@ Module MathModule3
             bottomCount = 0
         End If
 
-        defaultRetVal = Math.Abs(idealT - testCount) + Math.Abs(idealM - middleCount) + Math.Abs(idealB - bottomCount)
-
-        getDeviation = defaultRetVal
+        getDeviation = Math.Abs(idealT - topCount) + Math.Abs(idealM - middleCount) + Math.Abs(idealB - bottomCount)
 
     End Function
 

@@ -299,7 +299,7 @@ End Function
 
 Public Function getSEDP(ByVal f1 As Integer, ByVal f2 As Integer, ByVal n1 As Integer, ByVal n2 As Integer) As Single
     On Error GoTo err_Renamed
-    Dim p, q, sedp As Single
+    Dim p, q As Single
 
     If n1 = 0 Or n2 = 0 Then
         getSEDP = 0
@@ -308,8 +308,7 @@ Public Function getSEDP(ByVal f1 As Integer, ByVal f2 As Integer, ByVal n1 As In
 
     p = (f1 + f2) / (n1 + n2)
     q = 1 - p
-    sedp = Math.Sqrt(p * q * (1 / n1 + 1 / n2))
-    getSEDP = sedp
+    getSEDP = Math.Sqrt(p * q * (1 / n1 + 1 / n2))
     Exit Function
 
 err_Renamed:

@@ -30,10 +30,8 @@ err_handler:
     Private Sub changePathButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles changePathButton.Click
         FolderBrowserDialog1.SelectedPath = outputPath.Text
         FolderBrowserDialog1.ShowDialog()
-        Dim selectp As String
-        selectp = FolderBrowserDialog1.SelectedPath
         ' An empty selection leaves the existing output path unchanged.
-        If Len(selectp) > 0 Then outputPath.Text = FolderBrowserDialog1.SelectedPath
+        If Len(FolderBrowserDialog1.SelectedPath) > 0 Then outputPath.Text = FolderBrowserDialog1.SelectedPath
     End Sub
 
     ' The read-only path boxes act as their buttons; Change Path only while it is enabled.

@@ -66,7 +66,6 @@ Public Class changeSelected
             If itemChecks(counter).Checked Then
                 onCount = onCount + 1
             End If
-            item = items(counter)
         Next counter
 
         ' Below two, nothing is written and the form stays open.

@@ -4,8 +4,8 @@ Public Class convertForm
     Private inputFileName As String
     Private outFileName As String
     Private inFile As Integer, outFile As Integer
-    Private stringx As String
-    Private stringy As String
+    Private inputLine As String
+    Private convertedLine As String
     Private stringz As String
     Private skippedItems As Integer()
     Private skip As Boolean = False
@@ -70,9 +70,8 @@ errorHandler:
     Private Sub changePathButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles changePathButton.Click
         FolderBrowserDialog1.SelectedPath = outfileText.Text
         FolderBrowserDialog1.ShowDialog()
-        Dim s As String = FolderBrowserDialog1.SelectedPath
         ' Cancel leaves SelectedPath at the preset folder, so the text does not change.
-        If Len(s) > 0 Then outfileText.Text = FolderBrowserDialog1.SelectedPath
+        If Len(FolderBrowserDialog1.SelectedPath) > 0 Then outfileText.Text = FolderBrowserDialog1.SelectedPath
     End Sub
 
     Private Sub convertButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles convertButton.Click
@@ -181,11 +180,11 @@ errorHandler:
         ' An existing file is truncated here. The user has already confirmed the overwrite above.
         Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(outFileName)
         While sr.EndOfStream = False
-            stringx = sr.ReadLine
-            stringy = ""
+            inputLine = sr.ReadLine
+            convertedLine = ""
             ' Columns count from 1, the same as Mid, so skippedItems(0) is never read and a skip
             ' of 0 has no effect.
-            For i = 1 To Len(stringx)
+            For i = 1 To Len(inputLine)
                 skip = False
                 ' Columns past the end of the array were never named, so they are always
                 ' converted.
@@ -194,7 +193,7 @@ errorHandler:
                         skip = True
                     End If
                 End If
-                ch = Mid(stringx, i, 1)
+                ch = Mid(inputLine, i, 1)
                 If Not skip Then
                     If (ch >= "1") And (ch <= "9") Then
                         ' Shifts the digit 16 code points up the character table: "1" (49) becomes
@@ -202,13 +201,13 @@ errorHandler:
                         ' copied unchanged.
                         ch = Chr(Asc(ch) + 16)
                     End If
-                    stringy = stringy & ch
+                    convertedLine = convertedLine & ch
                 Else
-                    stringy = stringy & ch
+                    convertedLine = convertedLine & ch
 
                 End If
             Next i
-            sw.WriteLine(stringy)
+            sw.WriteLine(convertedLine)
         End While
         sr.Close()
         sw.Close()

@@ -65,13 +65,11 @@ Public Class otherToolsForm
     End Sub
 
     Private Sub changePathButton_Click(sender As Object, e As EventArgs) Handles changePathButton.Click
-        Dim tempString As String
         On Error GoTo 888
         FolderBrowserDialog1.SelectedPath = pathText.Text
         FolderBrowserDialog1.ShowDialog()
-        tempString = FolderBrowserDialog1.SelectedPath
         ' An empty selection keeps the previous path.
-        If Len(tempString) > 0 Then
+        If Len(FolderBrowserDialog1.SelectedPath) > 0 Then
             pathText.Text = FolderBrowserDialog1.SelectedPath
         End If
         Exit Sub

@@ -175,7 +175,7 @@ Public Class reSizeClass
         Dim newCurrentZoomSize As Single
         Dim targetIndex As Integer
         Dim offsets() As Single = New Single() {0, 0}
-        Dim xx As Boolean = False
+        Dim found As Boolean = False
         Dim i As Integer
         Dim B As Bitmap, a As Bitmap, G As Graphics
         Dim pb As PictureBox, allF As Form
@@ -216,14 +216,14 @@ Public Class reSizeClass
         i = 1
         ' The search starts at 1 because slot 0 is the top window. If no name matches, f is left as
         ' it is.
-        Do While Not xx And i <= UBound(originalSizes)
+        Do While Not found And i <= UBound(originalSizes)
             If UCase(originalSizes(i).formName) = UCase(f.Name) Then
                 targetIndex = i
-                xx = True
+                found = True
             End If
             i = i + 1
         Loop
-        If xx = False Then
+        If found = False Then
             MsgBox("Error")
             Exit Sub
         End If
