@@ -435,7 +435,7 @@ Module graphModule
 		Dim plotOffsetY As Long
 		Dim itemCt As Integer
 		Dim label0 As String, label1 As String = ""
-		Dim barX1 As Integer, barX2 As Long
+		Dim rowTop As Integer, barX2 As Long
 		Dim barXOffset As Integer
 		Dim plotOffsetX As Long
 		Dim pixPerUnit As Single
@@ -444,8 +444,8 @@ Module graphModule
 		Dim xTemp As Integer
 		Dim graphTitle As String
 		Dim yAxisTitle As String
-		Dim x3(3) As Integer, spaceX(3) As Integer
-		barX1 = 0
+		Dim x3(3) As Integer, spaceY(3) As Integer
+		rowTop = 0
 		j = 0
 
 		sf1 = New StringFormat(StringFormatFlags.NoClip)
@@ -468,8 +468,8 @@ Module graphModule
         x3(1) = 270
         x3(2) = 330
         x3(3) = 580
-        spaceX(0) = 20
-        spaceX(1) = 130
+        spaceY(0) = 20
+        spaceY(1) = 130
 
         '---------------plot item graph for quantile bar on upper left on new page------------
         For i = 0 To UBound(itemIds)
@@ -501,14 +501,14 @@ Module graphModule
                 Else
                     xTemp = x3(2) - 8
                 End If
-                g.DrawString(label0, fontCourier10, Brushes.DarkBlue, xTemp, barX1 + 5)
+                g.DrawString(label0, fontCourier10, Brushes.DarkBlue, xTemp, rowTop + 5)
                 '****draw y axis****
                 If j Mod 2 = 1 Then
                     xTemp = x3(0)
                 Else
                     xTemp = x3(2)
                 End If
-				g.DrawLine(Pens.Black, xTemp, barX1 + spaceX(0), xTemp, barX1 + spaceX(1)) 'y-axis
+				g.DrawLine(Pens.Black, xTemp, rowTop + spaceY(0), xTemp, rowTop + spaceY(1)) 'y-axis
 				'****y axis labels****
 				For yTemp = 1 To runFormat.quintiles ' label each section
 					label1 = CStr(yTemp) & "-"
@@ -518,27 +518,27 @@ Module graphModule
 						xTemp = x3(2) - 6 ' axis labels for right graph
 					End If
                     ' quintiles decrease from top to bottom
-                    g.DrawString(label1, fontCourier10, Brushes.DarkBlue, xTemp, barX1 + spaceX(1) - (yTemp * itemCt), sf1)
+                    g.DrawString(label1, fontCourier10, Brushes.DarkBlue, xTemp, rowTop + spaceY(1) - (yTemp * itemCt), sf1)
                 Next yTemp
                 '****draw x axis for quantile chart & labels****
                 If j Mod 2 = 1 Then
-                    g.DrawLine(Pens.Black, x3(0), barX1 + spaceX(1), x3(1), barX1 + spaceX(1))
-                    g.DrawString("Dif", fontCourier10, Brushes.Black, x3(1) + 4, barX1 + spaceX(1) - 10)
+                    g.DrawLine(Pens.Black, x3(0), rowTop + spaceY(1), x3(1), rowTop + spaceY(1))
+                    g.DrawString("Dif", fontCourier10, Brushes.Black, x3(1) + 4, rowTop + spaceY(1) - 10)
                 Else
-                    g.DrawLine(Pens.Black, x3(2), barX1 + spaceX(1), x3(3), barX1 + spaceX(1))
-                    g.DrawString("Dif", fontCourier10, Brushes.Black, x3(3) + 4, barX1 + spaceX(1) - 10)
+                    g.DrawLine(Pens.Black, x3(2), rowTop + spaceY(1), x3(3), rowTop + spaceY(1))
+                    g.DrawString("Dif", fontCourier10, Brushes.Black, x3(3) + 4, rowTop + spaceY(1) - 10)
                 End If
 				For yTemp = 1 To 10
                     If j Mod 2 = 1 Then
-                        g.DrawString("'", fontCourier10, Brushes.Black, x3(0) + (yTemp * pixPerUnit), barX1 + spaceX(1) + 1, sf1)
+                        g.DrawString("'", fontCourier10, Brushes.Black, x3(0) + (yTemp * pixPerUnit), rowTop + spaceY(1) + 1, sf1)
                     Else
-                        g.DrawString("'", fontCourier10, Brushes.Black, x3(2) + (yTemp * pixPerUnit), barX1 + spaceX(1) + 1, sf1)
+                        g.DrawString("'", fontCourier10, Brushes.Black, x3(2) + (yTemp * pixPerUnit), rowTop + spaceY(1) + 1, sf1)
                     End If
                     label1 = CStr(yTemp * 10)
                     If j Mod 2 = 1 Then
-                        g.DrawString(label1, fontCourier10, Brushes.Black, x3(0) + (yTemp * pixPerUnit), barX1 + spaceX(1) + 7, sf1)
+                        g.DrawString(label1, fontCourier10, Brushes.Black, x3(0) + (yTemp * pixPerUnit), rowTop + spaceY(1) + 7, sf1)
                     Else
-                        g.DrawString(label1, fontCourier10, Brushes.Black, x3(2) + (yTemp * pixPerUnit), barX1 + spaceX(1) + 7, sf1)
+                        g.DrawString(label1, fontCourier10, Brushes.Black, x3(2) + (yTemp * pixPerUnit), rowTop + spaceY(1) + 7, sf1)
                     End If
                 Next yTemp
                 '****plot the quantile difficulty points for this item****
@@ -546,18 +546,18 @@ Module graphModule
                     ' quintDifs(0) is drawn in the top row, labelled with the quantile count, and
                     ' the last entry in the bottom row, labelled 1. Negative entries draw nothing.
                     ' With 5 quantiles, a value of 60 in quintDifs(0) on the left chart lands at x
-                    ' 170, y barX1 + 32.
+                    ' 170, y rowTop + 32.
                     If items(itemNum - 1).quintDifs(runFormat.quintiles - 1 - yTemp) >= 0 Then
                         If j Mod 2 = 1 Then
                             xTemp = CInt(x3(0) + items(itemNum - 1).quintDifs(runFormat.quintiles - 1 - yTemp) / 100 * 250)
                         Else
                             xTemp = CInt(x3(2) + items(itemNum - 1).quintDifs(runFormat.quintiles - 1 - yTemp) / 100 * 250)
                         End If
-                        yTemp2 = barX1 + spaceX(1) - ((yTemp + 1) * itemCt) ' yTemp2 from top to bottom
+                        yTemp2 = rowTop + spaceY(1) - ((yTemp + 1) * itemCt) ' yTemp2 from top to bottom
                         g.DrawString("*", font15, Brushes.DarkRed, xTemp, yTemp2 + 2, sf1)
                     End If
                 Next yTemp
-                If j Mod 2 = 0 Then barX1 = barX1 + 160
+                If j Mod 2 = 0 Then rowTop = rowTop + 160
             End If
         Next i
         Exit Sub
@@ -579,14 +579,14 @@ Module graphModule
 		Dim label1 As String = ""
 		Dim itemLabel As String
 		Dim magX As Single
-		Dim barX1 As Integer
+		Dim rowTop As Integer
 		Dim plotOffsetY As Long
 		Dim scaleX As Single
 		Dim scaleXInt As Integer
 		Dim i As Integer, j As Integer
 		Dim yP2 As Integer
 		Dim minPlotY As Single, maxPlotY As Single
-		Dim plotY As Integer
+		Dim plotX As Integer
 		Dim theta As Single
 		Dim calcProp1 As Single
 		Dim diffLev As Single
@@ -604,17 +604,17 @@ Module graphModule
         barY2 = Int(100 * magX) '=100
         plotOffsetX = 20 * magX
         plotOffsetY = 20 * magX
-        barX1 = 0
+        rowTop = 0
         j = 0
         '----added for pt6:-----
-        Dim x3(3) As Integer, spaceX(3) As Integer
+        Dim x3(3) As Integer, spaceY(3) As Integer
         x3(0) = 20
         x3(1) = 260
         x3(2) = 330
         x3(3) = 580
-        spaceX(0) = 20
-        spaceX(1) = 120
-        spaceX(2) = 130
+        spaceY(0) = 20
+        spaceY(1) = 120
+        spaceY(2) = 130
         scaleXInt = 60
         ' 240 / 60 = 4 pixels per theta step of 0.1. The ticks are 40 pixels apart, one theta unit
         ' each.
@@ -629,7 +629,7 @@ Module graphModule
             ' position.
             If i > 0 Then
                 If itemNum Mod 2 = 1 Then
-                    barX1 = barX1 + (barY2 + 40)
+                    rowTop = rowTop + (barY2 + 40)
                     x3(0) = 20
                     x3(1) = 260
                 Else
@@ -639,22 +639,22 @@ Module graphModule
             End If
             diffLev = items(itemNum - 1).difLev / 100
             itemLabel = "Item: " & itemNum & " DL: " & diffLev & "  DI:" & items(itemNum - 1).disInd
-            g.DrawString(itemLabel, fontCourier8, Brushes.Blue, x3(0) - 8, barX1 + 5)
-            g.DrawLine(Pens.Black, x3(0) + midX, barX1 + spaceX(0), x3(0) + midX, barX1 + spaceX(1)) 'draw middle
+            g.DrawString(itemLabel, fontCourier8, Brushes.Blue, x3(0) - 8, rowTop + 5)
+            g.DrawLine(Pens.Black, x3(0) + midX, rowTop + spaceY(0), x3(0) + midX, rowTop + spaceY(1)) 'draw middle
             'draw vertical labels on beta=0
             For yTemp = 1 To 5
                 label1 = CStr(yTemp * 0.2)
                 ' The probability labels 0.2 to 1.0 are 20 pixels apart, printed beside the centre
                 ' line at theta 0.
-                g.DrawString(label1, fontCourier8, Brushes.Blue, x3(0) + barX2 / 2, barX1 + spaceX(1) - (yTemp * 20))
+                g.DrawString(label1, fontCourier8, Brushes.Blue, x3(0) + barX2 / 2, rowTop + spaceY(1) - (yTemp * 20))
             Next yTemp
             'draw horizontal axis dif lev
-            g.DrawLine(Pens.Black, x3(0), barX1 + spaceX(1), x3(1), barX1 + spaceX(1))
+            g.DrawLine(Pens.Black, x3(0), rowTop + spaceY(1), x3(1), rowTop + spaceY(1))
             'draw tick marks & xaxis labels logit
             For yTemp = 0 To 6
-                g.DrawLine(Pens.Black, x3(0) + (yTemp * tickX), barX1 + spaceX(1), x3(0) + (yTemp * tickX), barX1 + spaceX(1) + 5)
+                g.DrawLine(Pens.Black, x3(0) + (yTemp * tickX), rowTop + spaceY(1), x3(0) + (yTemp * tickX), rowTop + spaceY(1) + 5)
                 label1 = CStr(-3 + yTemp)
-                g.DrawString(label1, fontCourier8, Brushes.Black, x3(0) + (yTemp * tickX), barX1 + spaceX(1) + 5)
+                g.DrawString(label1, fontCourier8, Brushes.Black, x3(0) + (yTemp * tickX), rowTop + spaceY(1) + 5)
             Next yTemp
             '---plot item curve---
             eBase = 2.7182817
@@ -666,7 +666,7 @@ Module graphModule
             ' past 3, and the point count may be 60 or 61.
             For theta = -3 To 3 Step 0.1
                 yTemp = yTemp + 1
-                plotY = CInt(x3(0) + (yTemp * scaleX))
+                plotX = CInt(x3(0) + (yTemp * scaleX))
                 ' Each curve is 1 / (1 + e^(-a(theta - b))), and a proportion p is drawn 100 * p
                 ' pixels above the axis, as the labels are. With difLev 50 and disInd 40, b is 0.5
                 ' and a is 0.68. Both curves then pass 0.5 at theta 0.5, drawn 50 pixels above the axis.
@@ -674,10 +674,10 @@ Module graphModule
                 calcProp2 = (1 + eBase ^ (-1 * (theta - diffLev))) ^ -1
                 If calcProp2 > maxPlotY Then maxPlotY = calcProp2
                 If calcProp2 < minPlotY Then minPlotY = calcProp2
-                yP2 = CInt(barX1 + spaceX(1) - (100 * calcProp2))
-                g.DrawLine(Pens.Black, plotY, yP2, plotY, yP2 + 1)
-                yP2 = CInt(barX1 + spaceX(1) - (100 * calcProp1))
-                g.DrawLine(Pens.Red, plotY, yP2, plotY, yP2 + 1)
+                yP2 = CInt(rowTop + spaceY(1) - (100 * calcProp2))
+                g.DrawLine(Pens.Black, plotX, yP2, plotX, yP2 + 1)
+                yP2 = CInt(rowTop + spaceY(1) - (100 * calcProp1))
+                g.DrawLine(Pens.Red, plotX, yP2, plotX, yP2 + 1)
             Next theta
         Next i
         Exit Sub
