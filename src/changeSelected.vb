@@ -7,11 +7,11 @@ Public Class changeSelected
     Dim itemChecks() As CheckBox
 
     ''' <summary>
-    ''' Call before showing the form, since Load sizes everything from numItems; numItemx is the
-    ''' highest index, so 39 gives 40 boxes.
+    ''' Call before showing the form, since Load sizes everything from numItems; lastItemIndex is
+    ''' the highest index, so 39 gives 40 boxes.
     ''' </summary>
-    Public Sub setFixInputFormat(ByVal numItemx As Integer)
-        numItems = numItemx + 1
+    Public Sub setFixInputFormat(ByVal lastItemIndex As Integer)
+        numItems = lastItemIndex + 1
     End Sub
 
     Private Sub changeSelected_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

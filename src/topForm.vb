@@ -206,11 +206,11 @@ topError:
   Private Sub UserGuideToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserGuideToolStripMenuItem.Click
     Dim fname As String
     Dim objApp As Process
-    On Error GoTo panel1Err
+    On Error GoTo userGuideErr
     fname = Application.StartupPath & "\ExamAnalysis-UserGuide.pdf"
     objApp = System.Diagnostics.Process.Start(fname)
     Exit Sub
-panel1Err:
+userGuideErr:
 888:
     MsgBox("TopForm: " & Err.Description)
   End Sub
