@@ -184,11 +184,11 @@ Public Class ClassData
 
         'relevant initialised variables for the various data fuctions
         Public tStart As Integer
-        Public tend As Integer
+        Public tEnd As Integer
         Public mstart As Integer
         Public mEnd As Integer
         Public bStart As Integer
-        Public bend As Integer
+        Public bEnd As Integer
 
         Public difLevs() As Single
         Public totalAnswerStat(,) As Integer
