@@ -28,7 +28,7 @@ Partial Class unequalForm
         Me.ulimitLabel = New System.Windows.Forms.Label()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.ulimitText = New System.Windows.Forms.TextBox()
-        Me.unequal2Combo = New System.Windows.Forms.ComboBox()
+        Me.unequalModeCombo = New System.Windows.Forms.ComboBox()
         Me.unequalCombo = New System.Windows.Forms.ComboBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
@@ -85,15 +85,15 @@ Partial Class unequalForm
         Me.ulimitText.TabIndex = 7
         Me.ulimitText.Visible = False
         '
-        'unequal2Combo
+        'unequalModeCombo
         '
-        Me.unequal2Combo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.unequal2Combo.FormattingEnabled = True
-        Me.unequal2Combo.Items.AddRange(New Object() {"Percentile", "Percentage", "Z-score"})
-        Me.unequal2Combo.Location = New System.Drawing.Point(15, 125)
-        Me.unequal2Combo.Name = "unequal2Combo"
-        Me.unequal2Combo.Size = New System.Drawing.Size(101, 23)
-        Me.unequal2Combo.TabIndex = 3
+        Me.unequalModeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.unequalModeCombo.FormattingEnabled = True
+        Me.unequalModeCombo.Items.AddRange(New Object() {"Percentile", "Percentage", "Z-score"})
+        Me.unequalModeCombo.Location = New System.Drawing.Point(15, 125)
+        Me.unequalModeCombo.Name = "unequalModeCombo"
+        Me.unequalModeCombo.Size = New System.Drawing.Size(101, 23)
+        Me.unequalModeCombo.TabIndex = 3
         '
         'unequalCombo
         '
@@ -132,7 +132,7 @@ Partial Class unequalForm
         Me.Controls.Add(Me.ulimitLabel)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.unequal2Combo)
+        Me.Controls.Add(Me.unequalModeCombo)
         Me.Controls.Add(Me.unequalCombo)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.confirmButton)
@@ -150,7 +150,7 @@ Partial Class unequalForm
     Friend WithEvents confirmButton As System.Windows.Forms.Button
     Friend WithEvents ulimitLabel As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents unequal2Combo As System.Windows.Forms.ComboBox
+    Friend WithEvents unequalModeCombo As System.Windows.Forms.ComboBox
     Friend WithEvents unequalCombo As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label

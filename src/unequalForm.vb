@@ -19,7 +19,7 @@ Public Class unequalForm
         ' The list starts at "3", so the index is the group count minus 3. numUnequalGroup must
         ' lie between 3 and 20, or setting the index throws.
         unequalCombo.SelectedIndex = runFormat.numUnequalGroup - 3
-        unequal2Combo.SelectedIndex = runFormat.unequalMode
+        unequalModeCombo.SelectedIndex = runFormat.unequalMode
         numIntervals = runFormat.numUnequalGroup
         mode = runFormat.unequalMode
         ' This works on a copy, so edits do not touch runFormat until Confirm.
@@ -74,7 +74,7 @@ Public Class unequalForm
         ' The last upper limit is locked, so the user can only move the inner limits.
         upperLimitTexts(numIntervals - 1).Enabled = False
     End Sub
-    Private Sub unequalCombo_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles unequalCombo.SelectedIndexChanged, unequal2Combo.SelectedIndexChanged
+    Private Sub unequalCombo_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles unequalCombo.SelectedIndexChanged, unequalModeCombo.SelectedIndexChanged
         ''' <summary>
         ''' Procedure sets up initial scores when user changes the number of intervals
         ''' or the unequal intervals grouping criterion. THe initial values are based on 
@@ -88,11 +88,11 @@ Public Class unequalForm
         If Not begin Then
             numIntervals = unequalCombo.SelectedIndex + 3
             ReDim upperLimits(0 To numIntervals - 1)
-            If unequal2Combo.SelectedIndex = 0 Then
+            If unequalModeCombo.SelectedIndex = 0 Then
                 'equally spaced
                 interval = Math.Round(1 / numIntervals, 4)
                 upperLimits(0) = interval
-            ElseIf unequal2Combo.SelectedIndex = 1 Then
+            ElseIf unequalModeCombo.SelectedIndex = 1 Then
                 interval = Math.Round(100 / numIntervals, 4)
                 upperLimits(0) = interval
             Else
@@ -100,7 +100,7 @@ Public Class unequalForm
                 upperLimits(numIntervals - 1) = 2
                 interval = Math.Round(4 / numIntervals, 4)
             End If
-            If unequal2Combo.SelectedIndex = 2 Then
+            If unequalModeCombo.SelectedIndex = 2 Then
                 For i = numIntervals - 2 To 0 Step -1
                     upperLimits(i) = Math.Round(upperLimits(i + 1) - interval, 4)
                 Next i
@@ -108,11 +108,11 @@ Public Class unequalForm
                 For i = 1 To numIntervals - 1
                     upperLimits(i) = Math.Round(interval + upperLimits(i - 1), 4)
                 Next i
-                If unequal2Combo.SelectedIndex = 0 Then
+                If unequalModeCombo.SelectedIndex = 0 Then
                     ' The top limit is forced to exactly 1 or 100 so rounding cannot leave it
                     ' short. For n = 3 the limits are 0.3333, 0.6666, 1.
                     upperLimits(numIntervals - 1) = 1
-                ElseIf unequal2Combo.SelectedIndex = 1 Then
+                ElseIf unequalModeCombo.SelectedIndex = 1 Then
                     upperLimits(numIntervals - 1) = 100
 
                 End If
@@ -154,7 +154,7 @@ Public Class unequalForm
         End If
         runFormat.numUnequalGroup = unequalCombo.SelectedIndex + 3
         runFormat.unequal = True
-        runFormat.unequalMode = unequal2Combo.SelectedIndex
+        runFormat.unequalMode = unequalModeCombo.SelectedIndex
         ' runFormat is written only after every value has passed both checks.
         ReDim runFormat.unequalPortions(0 To numIntervals - 1)
         For counter = 0 To numIntervals - 1

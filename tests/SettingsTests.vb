@@ -135,7 +135,7 @@ Public Class SettingsTests
                                          OnShown("unequalForm", Sub(f)
                                                                     Dim u = CType(f, unequalForm)
                                                                     u.unequalCombo.SelectedIndex = 1
-                                                                    u.unequal2Combo.SelectedIndex = 1
+                                                                    u.unequalModeCombo.SelectedIndex = 1
                                                                     Click(u.confirmButton)
                                                                 End Sub)
                                          Click(AnalysisScreen().specifyButton)
