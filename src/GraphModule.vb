@@ -606,7 +606,6 @@ Module graphModule
         plotOffsetY = 20 * magX
         rowTop = 0
         j = 0
-        '----added for pt6:-----
         Dim x3(3) As Integer, spaceY(3) As Integer
         x3(0) = 20
         x3(1) = 260
