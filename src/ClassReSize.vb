@@ -156,17 +156,17 @@ errorSubText:
         Dim newTopLeftX As Integer
         Dim newTopLeftY As Integer
         Dim found As Boolean
-        Dim arr(1) As Single
+        Dim offsets(1) As Single
         On Error GoTo ResizeTextFormError
 
         found = False
-        arr(0) = 0
-        arr(1) = 0
+        offsets(0) = 0
+        offsets(1) = 0
         ' Below 81% zoom the window gets 8 extra pixels of width and 10 of height. For example,
         ' 800x600 at 0.75 becomes 608x460.
         If currentZoomSize < 0.81 Then
-            arr(0) = 10
-            arr(1) = 8
+            offsets(0) = 10
+            offsets(1) = 8
         End If
 
         With topForm ' the frames and panels are given priority here as w/o them the child forms are positioned oddly
@@ -175,8 +175,8 @@ errorSubText:
             originalTopLeftY = originalSizes(0).top + Int(0.5 * originalSizes(0).height)
             newTopLeftX = .Left + Int(0.5 * .Width)
             newTopLeftY = .Top + Int(0.5 * .Height)
-            .Width = originalSizes(0).width * currentZoomSize + arr(1)
-            .Height = originalSizes(0).height * currentZoomSize + arr(0)
+            .Width = originalSizes(0).width * currentZoomSize + offsets(1)
+            .Height = originalSizes(0).height * currentZoomSize + offsets(0)
             ' this form is never resized when the arrowkeys are used (its BorderStyle is FixedSingle), so the original position is restored
             ' otherwisw the Console appears off centre on the screen
             ' NOTE ZoomMagnify and ZoomReduce only change the size of the control set
