@@ -568,8 +568,8 @@ Module graphModule
 	''' <summary>
 	''' Draws two logistic curves for each 1-based item number in itemIds, over theta from -3 to 3.
 	''' Both are centred on the difficulty index as a fraction. The black curve has slope 1; the red
-	''' one has slope 1.7 times the discrimination index as a fraction. An item number of 0 or less
-	''' makes items(itemNum - 1) fail and ends in the handler.
+	''' one has slope 1.7 times the discrimination index as a fraction. Entries of 0 or less are
+	''' passed over.
 	''' </summary>
 	Public Sub drawGraphIRT(ByRef g As Graphics, ByRef itemIds() As Integer)
 		Dim fontCourier8 As Font
@@ -622,62 +622,64 @@ Module graphModule
         tickX = CInt(barX2 / 6)
         For i = 0 To UBound(itemIds)
             itemNum = itemIds(i)
-            ' Placement follows the parity of the item number, not its position in the list. After
-            ' the first item, an odd number starts a new row 140 pixels lower on the left, and an
-            ' even one goes on the right of the current row. The first item always uses the left
-            ' position.
-            If i > 0 Then
-                If itemNum Mod 2 = 1 Then
-                    rowTop = rowTop + (barY2 + 40)
-                    x3(0) = 20
-                    x3(1) = 260
-                Else
-                    x3(0) = 320
-                    x3(1) = 580
+            If itemNum > 0 Then 'don't try to plot item 0
+                ' Placement follows the parity of the item number, not its position in the list. After
+                ' the first item, an odd number starts a new row 140 pixels lower on the left, and an
+                ' even one goes on the right of the current row. The first item always uses the left
+                ' position.
+                If i > 0 Then
+                    If itemNum Mod 2 = 1 Then
+                        rowTop = rowTop + (barY2 + 40)
+                        x3(0) = 20
+                        x3(1) = 260
+                    Else
+                        x3(0) = 320
+                        x3(1) = 580
+                    End If
                 End If
+                diffLev = items(itemNum - 1).difLev / 100
+                itemLabel = "Item: " & itemNum & " DL: " & diffLev & "  DI:" & items(itemNum - 1).disInd
+                g.DrawString(itemLabel, fontCourier8, Brushes.Blue, x3(0) - 8, rowTop + 5)
+                g.DrawLine(Pens.Black, x3(0) + midX, rowTop + spaceY(0), x3(0) + midX, rowTop + spaceY(1)) 'draw middle
+                'draw vertical labels on beta=0
+                For yTemp = 1 To 5
+                    label1 = CStr(yTemp * 0.2)
+                    ' The probability labels 0.2 to 1.0 are 20 pixels apart, printed beside the centre
+                    ' line at theta 0.
+                    g.DrawString(label1, fontCourier8, Brushes.Blue, x3(0) + barX2 / 2, rowTop + spaceY(1) - (yTemp * 20))
+                Next yTemp
+                'draw horizontal axis dif lev
+                g.DrawLine(Pens.Black, x3(0), rowTop + spaceY(1), x3(1), rowTop + spaceY(1))
+                'draw tick marks & xaxis labels logit
+                For yTemp = 0 To 6
+                    g.DrawLine(Pens.Black, x3(0) + (yTemp * tickX), rowTop + spaceY(1), x3(0) + (yTemp * tickX), rowTop + spaceY(1) + 5)
+                    label1 = CStr(-3 + yTemp)
+                    g.DrawString(label1, fontCourier8, Brushes.Black, x3(0) + (yTemp * tickX), rowTop + spaceY(1) + 5)
+                Next yTemp
+                '---plot item curve---
+                eBase = 2.7182817
+                disInd = items(itemNum - 1).disInd / 100
+                ' 1.7 is the usual scaling that makes the logistic curve approximate the normal ogive.
+                disInd = disInd * 1.7
+                yTemp = -1
+                ' Single steps of 0.1 accumulate rounding, so the last value may fall just short of or
+                ' past 3, and the point count may be 60 or 61.
+                For theta = -3 To 3 Step 0.1
+                    yTemp = yTemp + 1
+                    plotX = CInt(x3(0) + (yTemp * scaleX))
+                    ' Each curve is 1 / (1 + e^(-a(theta - b))), and a proportion p is drawn 100 * p
+                    ' pixels above the axis, as the labels are. With difLev 50 and disInd 40, b is 0.5
+                    ' and a is 0.68. Both curves then pass 0.5 at theta 0.5, drawn 50 pixels above the axis.
+                    calcProp1 = (1 + eBase ^ (-1 * disInd * (theta - diffLev))) ^ -1
+                    calcProp2 = (1 + eBase ^ (-1 * (theta - diffLev))) ^ -1
+                    If calcProp2 > maxPlotY Then maxPlotY = calcProp2
+                    If calcProp2 < minPlotY Then minPlotY = calcProp2
+                    yP2 = CInt(rowTop + spaceY(1) - (100 * calcProp2))
+                    g.DrawLine(Pens.Black, plotX, yP2, plotX, yP2 + 1)
+                    yP2 = CInt(rowTop + spaceY(1) - (100 * calcProp1))
+                    g.DrawLine(Pens.Red, plotX, yP2, plotX, yP2 + 1)
+                Next theta
             End If
-            diffLev = items(itemNum - 1).difLev / 100
-            itemLabel = "Item: " & itemNum & " DL: " & diffLev & "  DI:" & items(itemNum - 1).disInd
-            g.DrawString(itemLabel, fontCourier8, Brushes.Blue, x3(0) - 8, rowTop + 5)
-            g.DrawLine(Pens.Black, x3(0) + midX, rowTop + spaceY(0), x3(0) + midX, rowTop + spaceY(1)) 'draw middle
-            'draw vertical labels on beta=0
-            For yTemp = 1 To 5
-                label1 = CStr(yTemp * 0.2)
-                ' The probability labels 0.2 to 1.0 are 20 pixels apart, printed beside the centre
-                ' line at theta 0.
-                g.DrawString(label1, fontCourier8, Brushes.Blue, x3(0) + barX2 / 2, rowTop + spaceY(1) - (yTemp * 20))
-            Next yTemp
-            'draw horizontal axis dif lev
-            g.DrawLine(Pens.Black, x3(0), rowTop + spaceY(1), x3(1), rowTop + spaceY(1))
-            'draw tick marks & xaxis labels logit
-            For yTemp = 0 To 6
-                g.DrawLine(Pens.Black, x3(0) + (yTemp * tickX), rowTop + spaceY(1), x3(0) + (yTemp * tickX), rowTop + spaceY(1) + 5)
-                label1 = CStr(-3 + yTemp)
-                g.DrawString(label1, fontCourier8, Brushes.Black, x3(0) + (yTemp * tickX), rowTop + spaceY(1) + 5)
-            Next yTemp
-            '---plot item curve---
-            eBase = 2.7182817
-            disInd = items(itemNum - 1).disInd / 100
-            ' 1.7 is the usual scaling that makes the logistic curve approximate the normal ogive.
-            disInd = disInd * 1.7
-            yTemp = -1
-            ' Single steps of 0.1 accumulate rounding, so the last value may fall just short of or
-            ' past 3, and the point count may be 60 or 61.
-            For theta = -3 To 3 Step 0.1
-                yTemp = yTemp + 1
-                plotX = CInt(x3(0) + (yTemp * scaleX))
-                ' Each curve is 1 / (1 + e^(-a(theta - b))), and a proportion p is drawn 100 * p
-                ' pixels above the axis, as the labels are. With difLev 50 and disInd 40, b is 0.5
-                ' and a is 0.68. Both curves then pass 0.5 at theta 0.5, drawn 50 pixels above the axis.
-                calcProp1 = (1 + eBase ^ (-1 * disInd * (theta - diffLev))) ^ -1
-                calcProp2 = (1 + eBase ^ (-1 * (theta - diffLev))) ^ -1
-                If calcProp2 > maxPlotY Then maxPlotY = calcProp2
-                If calcProp2 < minPlotY Then minPlotY = calcProp2
-                yP2 = CInt(rowTop + spaceY(1) - (100 * calcProp2))
-                g.DrawLine(Pens.Black, plotX, yP2, plotX, yP2 + 1)
-                yP2 = CInt(rowTop + spaceY(1) - (100 * calcProp1))
-                g.DrawLine(Pens.Red, plotX, yP2, plotX, yP2 + 1)
-            Next theta
         Next i
         Exit Sub
 888:    MsgBox("IRTGraphModule:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description, MsgBoxStyle.OkOnly)

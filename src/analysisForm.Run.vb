@@ -667,7 +667,7 @@ Partial Public Class analysisForm
             Dim nItemToPlot As Integer = 0
             For mj = 0 To items.Count - 1
                 If items(mj).onFlag = 1 Then
-                    itemIds(nItemToPlot) = items(mj).itemID
+                    itemIds(nItemToPlot) = mj + 1
                     nItemToPlot = nItemToPlot + 1
                 End If
                 If nItemToPlot = 10 Or (mj = items.Count - 1 And nItemToPlot > 0) Then

@@ -30,6 +30,18 @@ Public Class IrtTests
                        Dim black = Function(x As Integer, y As Integer) page.GetPixel(x, y).ToArgb() = Drawing.Color.Black.ToArgb()
                        Assert.True(Enumerable.Range(60, 59).Any(Function(y) black(20, y)))
                        Assert.Equal(20, Enumerable.Range(0, 120).First(Function(y) Enumerable.Range(20, 241).Any(Function(x) black(x, y))))
+                       ' Step 4's IRT pages take item positions, not the IDS line's 101..., and pass over a part page's empty slots.
+                       Browse("mixed-wts-ids.txt")
+                       Format(3, 1)
+                       AnalysisScreen().IRTCheck.Checked = True
+                       Try
+                           Messages.Clear()
+                           Run4()
+                       Finally
+                           AnalysisScreen().IRTCheck.Checked = False
+                       End Try
+                       Assert.True(Said("Analysis completed."), String.Join("|", Messages))
+                       Assert.DoesNotContain(Messages, Function(m) m.StartsWith("IRTGraphModule"))
                    End Sub)
     End Sub
 End Class
